@@ -1,0 +1,56 @@
+Partial Class frmImage
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents picImage As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolStripImage As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbLoad As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbGenerate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSend As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbHALT As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbPause As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbLoadGCode As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripTools As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbZoom As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbRotRight As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbRotLeft As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbFlipVert As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbFlipHor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbInvert As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents pb As System.Windows.Forms.ProgressBar
+    Private WithEvents gbDimensions As System.Windows.Forms.GroupBox
+    Private WithEvents label11 As System.Windows.Forms.Label
+    Private WithEvents txtRes As System.Windows.Forms.TextBox
+    Private WithEvents cbLockRatio As System.Windows.Forms.CheckBox
+    Private WithEvents label9 As System.Windows.Forms.Label
+    Private WithEvents txtHeight As System.Windows.Forms.TextBox
+    Private WithEvents label8 As System.Windows.Forms.Label
+    Private WithEvents txtWidth As System.Windows.Forms.TextBox
+    Private WithEvents cbDirthering As System.Windows.Forms.ComboBox
+    Friend WithEvents ImageList As System.Windows.Forms.ImageList
+    Friend WithEvents tsbSaveGCode As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbViewGCode As System.Windows.Forms.ToolStripButton
+    Private WithEvents gbImg As System.Windows.Forms.GroupBox
+    Private WithEvents lblGamma As System.Windows.Forms.Label
+    Private WithEvents tBarGamma As System.Windows.Forms.TrackBar
+    Private WithEvents lblBrightness As System.Windows.Forms.Label
+    Private WithEvents tBarBrightness As System.Windows.Forms.TrackBar
+    Private WithEvents lblContrast As System.Windows.Forms.Label
+    Private WithEvents tBarContrast As System.Windows.Forms.TrackBar
+    Private WithEvents label4 As System.Windows.Forms.Label
+    Private WithEvents label2 As System.Windows.Forms.Label
+    Private WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripScan As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbBiDir As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbMonoDir As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbSoglia As System.Windows.Forms.TrackBar
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents tsbCornice As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbContour As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbUnLock As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbScanHor As System.Windows.Forms.ToolStripButton
+End Class
