@@ -31,13 +31,6 @@ Partial Public Class frmImage
 
 #Region "Funzioni base Disegno DXF"
 
-    Private Enum Rotations As Integer
-        Rot0 = 0
-        Rot90 = 90
-        Rot180 = 180
-        Rot270 = 270
-    End Enum
-
     Private Enum FlipMode As Integer
         None = 0
         Vert = 1

@@ -50,10 +50,4 @@ Partial Public Class frmImage
 
 #End Region
 
-#Region "Delegati"
-    Private Delegate Sub _Conn(ByVal Ok As Boolean)
-    Private Delegate Sub _SetParam(ByVal _Nome As String, ByVal _Power As Byte, ByVal _Speed As Long, ByVal _Repeat As Integer, ByVal _Wait As Integer, ByVal _X As Integer, ByVal _Y As Integer)
-
-#End Region
-
 End Class

@@ -41,6 +41,8 @@ Public Class frmStart
         Next
 
         If Not CultSel Then
+            ' Under Mono, Load runs before the window is mapped, and only a new Show after Hide maps it.
+            Me.Hide()
             Me.Show()
         End If
         ' Load does not return until a language is confirmed: DoEvents keeps the form responsive

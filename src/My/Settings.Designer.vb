@@ -43,6 +43,39 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Normal")>  _
+        Public Property WinState() As Global.System.Windows.Forms.FormWindowState
+            Get
+                Return CType(Me("WinState"),Global.System.Windows.Forms.FormWindowState)
+            End Get
+            Set
+                Me("WinState") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")>  _
+        Public Property WinLoc() As Global.System.Drawing.Point
+            Get
+                Return CType(Me("WinLoc"),Global.System.Drawing.Point)
+            End Get
+            Set
+                Me("WinLoc") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("1024, 740")>  _
+        Public Property WinSize() As Global.System.Drawing.Size
+            Get
+                Return CType(Me("WinSize"),Global.System.Drawing.Size)
+            End Get
+            Set
+                Me("WinSize") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

@@ -1,0 +1,74 @@
+''' <summary>
+''' The main window: a menu, the image window frmImage inside it, and a status bar with the
+''' program's version and its messages.
+''' </summary>
+Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents stbStatus As New StatusStrip
+    Friend stbPanelInfo As New ToolStripStatusLabel With {.Spring = True, .TextAlign = ContentAlignment.MiddleLeft}
+    Friend stbPanelVersion As New ToolStripStatusLabel
+    Friend WithEvents mnuMain As New MenuStrip
+    Friend WithEvents mnuExit As New ToolStripMenuItem("Exit")
+    Private pnlHost As New Panel With {.Dock = DockStyle.Fill}
+    Public FImage As frmImage
+
+    Private Delegate Sub _Info(ByVal Text As String)
+
+    Public Sub New()
+        Text = "RobotLaser"
+        Size = New Size(1024, 740)
+        stbStatus.Items.AddRange(New ToolStripItem() {stbPanelInfo, stbPanelVersion})
+        mnuMain.Items.Add(New ToolStripMenuItem("File", Nothing, mnuExit))
+        Controls.Add(pnlHost)
+        Controls.Add(stbStatus)
+        Controls.Add(mnuMain)
+        MainMenuStrip = mnuMain
+    End Sub
+
+    ''' <summary>Shows Text in the status bar, also when called from another thread.</summary>
+    Public Sub Info(ByVal Text As String)
+        If InvokeRequired Then
+            BeginInvoke(New _Info(AddressOf Info), Text)
+            Return
+        End If
+        stbPanelInfo.Text = Text
+    End Sub
+
+    ''' <summary>Form(n) shows the image window inside the main window; Form(-1) closes it.</summary>
+    Public Sub Form(ByVal n As Integer)
+        If n < 0 Then
+            If FImage IsNot Nothing Then FImage.Close()
+            FImage = Nothing
+            Return
+        End If
+        If FImage Is Nothing OrElse FImage.IsDisposed Then
+            FImage = New frmImage With {.TopLevel = False, .FormBorderStyle = FormBorderStyle.None, .Dock = DockStyle.Fill}
+            pnlHost.Controls.Add(FImage)
+        End If
+        FImage.Show()
+    End Sub
+
+    ''' <summary>Hands the connection state on to the image window.</summary>
+    Public Sub Conn(ByVal Ok As Boolean)
+        If FImage IsNot Nothing Then FImage.Conn(Ok)
+    End Sub
+
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Form(0)
+    End Sub
+
+    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        My.Settings.WinState = WindowState
+        If WindowState = FormWindowState.Normal Then
+            My.Settings.WinLoc = Location
+            My.Settings.WinSize = Size
+        End If
+        UpdateCfg()
+    End Sub
+
+    Private Sub mnuExit_Click(sender As Object, e As EventArgs) Handles mnuExit.Click
+        Close()
+    End Sub
+
+End Class
