@@ -20,6 +20,8 @@ Partial Public Class frmImage
         InvalidateGCode()
         UpdateModInfo()
         tsbGenerate.Enabled = False
+        ApplConst.AutoZoom = False
+        tsbZoom_Click(tsbZoom, EventArgs.Empty)
         Starting = False
     End Sub
 #End Region
@@ -36,6 +38,13 @@ Partial Public Class frmImage
         ImgFileName = FileName
         lblFileType.Text = IO.Path.GetExtension(FileName).TrimStart("."c).ToUpper
         DXFMode = lblFileType.Text = "DXF"
+        ' A drawing is traced through its geometry (NC2CL_NQE); a picture by a raster mode.
+        If DXFMode Then
+            ApplConst.TraceMode = TraceType.NC2CL_NQE
+        ElseIf ApplConst.TraceMode = TraceType.NC2CL_NQE Then
+            ApplConst.TraceMode = TraceType.D2T_NQE
+        End If
+        SetValidTSButtons()
         If DXFMode Then
             ApplConst.LoadedImage = Nothing
             ApplConst.adjustedImage = Nothing
@@ -75,6 +84,15 @@ Partial Public Class frmImage
 #End Region
 
 #Region "Rotate and flip"
+    ''' <summary>
+    ''' A turned copy: under Mono a bitmap that was drawn on ignores a flip in place, while a copy
+    ''' of its pixels takes it.
+    ''' </summary>
+    Private Shared Function Turned(Img As Bitmap, T As RotateFlipType) As Bitmap
+        Turned = Img.Clone(New Rectangle(Point.Empty, Img.Size), Img.PixelFormat)
+        Turned.RotateFlip(T)
+    End Function
+
     Private Sub tsbRotate_Click(sender As Object, e As EventArgs) Handles tsbRotRight.Click, tsbRotLeft.Click
         ' Rotations count counter-clockwise: a turn to the right adds 270.
         Dim Turn As Integer = If(sender Is tsbRotRight, 270, 90)
@@ -83,8 +101,8 @@ Partial Public Class frmImage
             ModifyDXF(CurrRot, CurrFlip)
         ElseIf ApplConst.adjustedImage IsNot Nothing Then
             Dim T As RotateFlipType = If(sender Is tsbRotRight, RotateFlipType.Rotate90FlipNone, RotateFlipType.Rotate270FlipNone)
-            ApplConst.originalImage.RotateFlip(T)
-            ApplConst.adjustedImage.RotateFlip(T)
+            ApplConst.originalImage = Turned(ApplConst.originalImage, T)
+            ApplConst.adjustedImage = Turned(ApplConst.adjustedImage, T)
             Ratio = 1 / Ratio
             Dim W As String = txtWidth.Text
             txtWidth.Text = txtHeight.Text
@@ -104,8 +122,8 @@ Partial Public Class frmImage
             ModifyDXF(CurrRot, CurrFlip)
         ElseIf ApplConst.adjustedImage IsNot Nothing Then
             Dim T As RotateFlipType = If(F = FlipMode.Vert, RotateFlipType.RotateNoneFlipY, RotateFlipType.RotateNoneFlipX)
-            ApplConst.originalImage.RotateFlip(T)
-            ApplConst.adjustedImage.RotateFlip(T)
+            ApplConst.originalImage = Turned(ApplConst.originalImage, T)
+            ApplConst.adjustedImage = Turned(ApplConst.adjustedImage, T)
             userAdjust()
             InvalidateGCode()
         End If

@@ -1,0 +1,202 @@
+<TestFixture>
+Public Class ImageWindowTests
+
+    Private F As frmImage
+
+    ''' <summary>A 20 x 10 picture: black, with a red pixel at 1,1 and a white column at x = 19.</summary>
+    Public Shared Function Picture() As String
+        Dim B As New Bitmap(20, 10)
+        Using G As Graphics = Graphics.FromImage(B)
+            G.Clear(Color.Black)
+        End Using
+        B.SetPixel(1, 1, Color.Red)
+        For Y As Integer = 0 To 9
+            B.SetPixel(19, Y, Color.White)
+        Next
+        Dim Path As String = IO.Path.Combine(Program.Dir, "picture.png")
+        B.Save(Path, Imaging.ImageFormat.Png)
+        Return Path
+    End Function
+
+    <SetUp>
+    Public Sub Open()
+        WriteCfg("Culture=en-US")
+        Start()
+        F = Image()
+        F.LoadFile(Picture())
+        Pump()
+    End Sub
+
+    <TearDown>
+    Public Sub Close()
+        ApplConst.F_Main.Close()
+    End Sub
+
+    ''' <summary>A control that the form keeps private.</summary>
+    Private Function C(Name As String) As Object
+        Return Field(F, Name)
+    End Function
+
+    Private Function Shown() As Bitmap
+        Return CType(F.picImage.Image, Bitmap)
+    End Function
+
+    <Test>
+    Public Sub LoadShowsPictureGreyscaledWithItsSizeInMm()
+        Assert.That(Shown().Size, Iz.EqualTo(New Size(20, 10)))
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(76).Within(1))
+        Assert.That(Shown().GetPixel(1, 1).G, Iz.EqualTo(76).Within(1))
+        Assert.That(C("txtWidth").Text, Iz.EqualTo("2"))
+        Assert.That(C("txtHeight").Text, Iz.EqualTo("1"))
+        Assert.That(F.lblFileType.Text, Iz.EqualTo("PNG"))
+        Assert.That(F.tsbGenerate.Enabled, Iz.True)
+        Assert.That(C("cbDirthering").SelectedIndex, Iz.EqualTo(1))
+    End Sub
+
+    <Test>
+    Public Sub ColorMap8KeepsColour()
+        ApplConst.GreyMode = ApplConst.GreyType.ColorMap8
+        F.LoadFile(Picture())
+        ApplConst.GreyMode = ApplConst.GreyType.Grey256
+        Assert.That(Shown().GetPixel(1, 1).ToArgb, Iz.EqualTo(Color.Red.ToArgb))
+    End Sub
+
+    <Test>
+    Public Sub ZoomSwitchesBetweenFitAndActualSize()
+        Assert.That(F.picImage.SizeMode, Iz.EqualTo(PictureBoxSizeMode.Zoom))
+        Click(F.tsbZoom)
+        Assert.That(F.picImage.SizeMode, Iz.EqualTo(PictureBoxSizeMode.AutoSize))
+        Assert.That(F.picImage.Size, Iz.EqualTo(New Size(20, 10)))
+        Click(F.tsbZoom)
+        Assert.That(ApplConst.AutoZoom, Iz.True)
+    End Sub
+
+    <Test>
+    Public Sub RotateAndFlipTurnThePictureAndShowTheirState()
+        Click(F.tsbRotRight)
+        Assert.That(Shown().Size, Iz.EqualTo(New Size(10, 20)))
+        ' Rotated right, the white right column becomes the bottom row.
+        Assert.That(Shown().GetPixel(5, 19).R, Iz.EqualTo(255))
+        Assert.That(C("txtWidth").Text, Iz.EqualTo("1"))
+        Assert.That(F.tslModInfo.Text, Does.StartWith("Rot 270"))
+        Click(F.tsbRotLeft)
+        Click(F.tsbFlipHor)
+        Assert.That(Shown().GetPixel(0, 5).R, Iz.EqualTo(255))
+        Click(F.tsbFlipVert)
+        Assert.That(F.tslModInfo.Text, Does.Contain("Flip 3"))
+        Click(F.tsbReload)
+        Assert.That(Shown().GetPixel(19, 5).R, Iz.EqualTo(255))
+        Assert.That(F.tslModInfo.Text, Does.Contain("None"))
+    End Sub
+
+    <Test>
+    Public Sub InvertThresholdContourAndDither()
+        Click(F.tsbInvert)
+        Assert.That(Shown().GetPixel(0, 0).R, Iz.EqualTo(255))
+        F.txtSoglia.Text = "100"
+        Run(F, "txtSoglia_Leave", F.txtSoglia, EventArgs.Empty)
+        Assert.That(F.tbSoglia.Value, Iz.EqualTo(100))
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(0))
+        Assert.That(Shown().GetPixel(19, 1).R, Iz.EqualTo(255))
+        Click(F.tsbContour)
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(255))
+        C("cbDirthering").SelectedIndex = 2
+        Pump()
+        For X As Integer = 0 To 19
+            Assert.That({0, 255}, Has.Member(CInt(Shown().GetPixel(X, 3).R)))
+        Next
+    End Sub
+
+    <Test>
+    Public Sub DitherSpreadsTheErrorToTheNearestPaletteColours()
+        ' A flat 50% grey dithered to black and white comes out about half white.
+        Dim Grey As New Bitmap(10, 10)
+        Using G As Graphics = Graphics.FromImage(Grey)
+            G.Clear(Color.FromArgb(128, 128, 128))
+        End Using
+        Dim D As Bitmap = FloydSteinbergDither.Process(Grey, {Color.Black, Color.White})
+        Dim White As Integer = 0
+        For Y As Integer = 0 To 9
+            For X As Integer = 0 To 9
+                If D.GetPixel(X, Y).R = 255 Then White += 1 Else Assert.That(D.GetPixel(X, Y).R, Iz.EqualTo(0))
+            Next
+        Next
+        Assert.That(White, Iz.InRange(45, 55))
+    End Sub
+
+    <Test>
+    Public Sub WidthWithRatioLockedSetsHeight()
+        C("txtWidth").Text = "8"
+        Run(F, "txtWidth_Leave", C("txtWidth"), EventArgs.Empty)
+        Assert.That(C("txtHeight").Text, Iz.EqualTo("4"))
+        Assert.That(ApplConst.ImgWidth, Iz.EqualTo(8))
+        C("cbLockRatio").Checked = False
+        C("txtHeight").Text = "7"
+        Run(F, "txtHeight_Leave", C("txtHeight"), EventArgs.Empty)
+        Assert.That(C("txtWidth").Text, Iz.EqualTo("8"))
+        Assert.That(ApplConst.ImgHeight, Iz.EqualTo(7))
+        C("cbLockRatio").Checked = True
+        Assert.That(Field(F, "Ratio"), Iz.EqualTo(8 / 7).Within(0.001))
+        C("txtRes").Text = "0,2"
+        Run(F, "txtRes_Leave", C("txtRes"), EventArgs.Empty)
+        Assert.That(ApplConst.Resolution, Iz.EqualTo(0.2F))
+    End Sub
+
+    <Test>
+    Public Sub OriginBaseAndOffset()
+        F.rbOr5.Checked = True
+        Assert.That(ApplConst.OriginBase, Iz.EqualTo(5))
+        Assert.That(C("txtOriginX").Text, Iz.EqualTo("1"))
+        C("txtOriginX").Text = "11"
+        C("txtOriginY").Text = "20"
+        Run(F, "txtOrigin_Leave", C("txtOriginX"), EventArgs.Empty)
+        Assert.That(ApplConst.OriginX, Iz.EqualTo(10))
+        Assert.That(C("lblOriginX0").Text, Iz.EqualTo("(10)"))
+        F.rbOr1.Checked = True
+    End Sub
+
+    <Test>
+    Public Sub ShiftOriginForEachBase()
+        ApplConst.ImgWidth = 100
+        ApplConst.ImgHeight = 40
+        Dim Expected = {New Point(5, 5), New Point(55, 5), New Point(105, 5), New Point(5, 25), New Point(55, 25), New Point(105, 25), New Point(5, 45), New Point(55, 45), New Point(105, 45)}
+        For Base As Integer = 1 To 9
+            Assert.That(Run(F, "ShiftOrigin", Base, New Point(5, 5), True), Iz.EqualTo(Expected(Base - 1)), "base " & Base)
+            Assert.That(Run(F, "ShiftOrigin", Base, Expected(Base - 1), False), Iz.EqualTo(New Point(5, 5)), "back from base " & Base)
+        Next
+        Assert.That(Run(F, "ShiftOrigin", 0, New Point(5, 5), True), Iz.EqualTo(New Point(0, 0)))
+    End Sub
+
+    <Test>
+    Public Sub PictureClickKeepsThePointInMm()
+        Click(F.tsbZoom)
+        Run(F, "picImage_MouseDown", F.picImage, New MouseEventArgs(MouseButtons.Left, 1, 4, 2, 0))
+        Assert.That(F.txtCoord.Text, Iz.EqualTo("X 0.4 Y 0.8"))
+    End Sub
+
+    <Test>
+    Public Sub ScanModesEnableTheirButtons()
+        Click(F.tsbSilhouette)
+        Assert.That(ApplConst.TraceMode, Iz.EqualTo(ApplConst.TraceType.JARVIS_March))
+        Assert.That(F.tsbSilhouette.Checked, Iz.True)
+        Assert.That(F.tsbBiDir.Checked, Iz.False)
+        Click(F.tsbEdge)
+        Assert.That(F.tsbScanHor.Enabled Or F.tsbDotMode.Enabled, Iz.False)
+        Click(F.tsbMonoDir)
+        Assert.That(F.tsbMonoDir.Checked And Not F.tsbBiDir.Checked, Iz.True)
+        Assert.That(F.tsbScanDiag.Enabled, Iz.False)
+        Click(F.tsbDotMode)
+        Assert.That(F.tsbScanDiag.Enabled And F.tsbDotMode.Checked, Iz.True)
+        Assert.That(F.tsbAddBorder.Enabled, Iz.False)
+        Click(F.tsbDotMode)
+        Click(F.tsbScanVert)
+        Assert.That(ApplConst.PatternMode, Iz.EqualTo(ApplConst.PatternType.Single))
+        Assert.That(F.tsbAddBorder.Enabled, Iz.False)
+        Click(F.tsbScanHor)
+        Click(F.tsbAddBorder)
+        Assert.That(ApplConst.WhiteBorder And F.tsbAddBorder.Checked, Iz.True)
+        Click(F.tsbAddBorder)
+        Click(F.tsbBiDir)
+    End Sub
+
+End Class
