@@ -175,13 +175,14 @@ Partial Public Class frmImage
 
         Center.X = 0
         Center.Y = 0
-        ' A quarter turn exchanges width and height, so the extents are swapped before
-        ' ComputeScalingFactor uses them.
-        Select Case Math.Abs(Delta)
-            Case 90, 270
-                Swap(DXF_Lib.MinX, DXF_Lib.MinY)
-                Swap(DXF_Lib.MaxX, DXF_Lib.MaxY)
-        End Select
+        ' The extents turn and mirror with the drawing before ComputeScalingFactor uses them: a
+        ' quarter turn exchanges width and height, and a turn or mirror changes their signs.
+        Dim Corner1 As Point = FlipHV(Center, RotateXY(Center, New Point(DXF_Lib.MinX, DXF_Lib.MinY), Delta), NewFlip)
+        Dim Corner2 As Point = FlipHV(Center, RotateXY(Center, New Point(DXF_Lib.MaxX, DXF_Lib.MaxY), Delta), NewFlip)
+        DXF_Lib.MinX = Math.Min(Corner1.X, Corner2.X)
+        DXF_Lib.MaxX = Math.Max(Corner1.X, Corner2.X)
+        DXF_Lib.MinY = Math.Min(Corner1.Y, Corner2.Y)
+        DXF_Lib.MaxY = Math.Max(Corner1.Y, Corner2.Y)
 
         'Pt Nodes
         For ID = 0 To DXF_Lib.ArrTot_Points - 1

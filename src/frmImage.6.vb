@@ -49,6 +49,7 @@ Partial Public Class frmImage
             ApplConst.LoadedImage = Nothing
             ApplConst.adjustedImage = Nothing
             ReadDXFFile(FileName)
+            ShowDXFSize()
         Else
             Using Img As Image = Image.FromFile(FileName)
                 ApplConst.LoadedImage = New Bitmap(Img)
@@ -64,9 +65,19 @@ Partial Public Class frmImage
         SetOrigin(-1)
     End Sub
 
+    ''' <summary>The drawing's size in mm, one drawing unit a mm.</summary>
+    Private Sub ShowDXFSize()
+        txtWidth.Text = ((DXF_Lib.MaxX - DXF_Lib.MinX) / DXF_Lib.Units).ToString
+        txtHeight.Text = ((DXF_Lib.MaxY - DXF_Lib.MinY) / DXF_Lib.Units).ToString
+        If DXF_Lib.MaxY > DXF_Lib.MinY Then Ratio = (DXF_Lib.MaxX - DXF_Lib.MinX) / (DXF_Lib.MaxY - DXF_Lib.MinY)
+        DXF_Lib.DXF_Scale = 1
+        DimRefresh()
+    End Sub
+
     Private Sub tsbReload_Click(sender As Object, e As EventArgs) Handles tsbReload.Click
         If DXFMode Then
             ReadDXFFile(ImgFileName)
+            ShowDXFSize()
             LastRot = Rotations.Rot0
             LastFlip = FlipMode.None
         End If
@@ -99,6 +110,7 @@ Partial Public Class frmImage
         CurrRot = CType((CurrRot + Turn) Mod 360, Rotations)
         If DXFMode Then
             ModifyDXF(CurrRot, CurrFlip)
+            ShowDXFSize()
         ElseIf ApplConst.adjustedImage IsNot Nothing Then
             Dim T As RotateFlipType = If(sender Is tsbRotRight, RotateFlipType.Rotate90FlipNone, RotateFlipType.Rotate270FlipNone)
             ApplConst.originalImage = Turned(ApplConst.originalImage, T)
