@@ -11,6 +11,8 @@ Partial Public Class frmImage
         txtHeight.Text = ImgHeight.ToString
         txtRes.Text = Resolution.ToString.Replace(",", ".")
         txtSoglia.Text = tbSoglia.Value.ToString
+        nudMaxSpeed.Value = Math.Max(nudMaxSpeed.Minimum, Math.Min(nudMaxSpeed.Maximum, ApplConst.MaxSpeed))
+        chkOverride_CheckedChanged(chkOverride, EventArgs.Empty)
         For Each C As Control In GroupBox1.Controls
             If TypeOf C Is RadioButton AndAlso CStr(C.Tag) = OriginBase.ToString Then CType(C, RadioButton).Checked = True
         Next
@@ -157,6 +159,8 @@ Partial Public Class frmImage
     Private Sub txtSoglia_Leave(sender As Object, e As EventArgs) Handles txtSoglia.Leave
         tbSoglia.Value = Math.Max(tbSoglia.Minimum, Math.Min(tbSoglia.Maximum, CInt(Val(txtSoglia.Text))))
         txtSoglia.Text = tbSoglia.Value.ToString
+        nudMaxSpeed.Value = Math.Max(nudMaxSpeed.Minimum, Math.Min(nudMaxSpeed.Maximum, ApplConst.MaxSpeed))
+        chkOverride_CheckedChanged(chkOverride, EventArgs.Empty)
         If ApplConst.originalImage Is Nothing Then Exit Sub
         Dim A As New ImgArray(New Bitmap(ApplConst.originalImage))
         A.Discretize(CByte(tbSoglia.Value))
