@@ -2,41 +2,96 @@ Imports System.IO.Ports
 
 ''' <summary>
 ''' The serial link to the engraver, set by SerialPortCfg: "port,baud,parity,data bits,stop bits,handshake".
+''' A reader thread splits what arrives into lines, which ReadLine hands out in order.
 ''' </summary>
 Public Module SerPort
     Public SerialPortCfg As String = ""
     ''' <summary>Read time-out in ms.</summary>
     Public SerTimeOut As Integer = 2000
-    Public Port As SerialPort
+    Private Port As SerialPort
+    Private Link As IO.Stream
+    Private Incoming As IO.Stream
+    Private Lines As Concurrent.BlockingCollection(Of String)
+    Private Reader As Threading.Thread
 
     ''' <summary>Opens the configured port; the old one is closed first.</summary>
-    Public Function Open() As SerialPort
+    Public Sub Open()
         Close()
         Dim A() As String = SerialPortCfg.Split(","c)
         Port = New SerialPort(A(0).Trim, CInt(Val(A(1))), [Enum].Parse(GetType(Parity), A(2), True), CInt(Val(A(3))), [Enum].Parse(GetType(StopBits), A(4), True))
         Port.Handshake = [Enum].Parse(GetType(Handshake), A(5), True)
-        Port.ReadTimeout = SerTimeOut
-        Port.NewLine = vbLf
-        Port.Open()
-        Return Port
+        Port.ReadTimeout = 500
+        Try
+            Port.Open()
+            Link = Port.BaseStream
+            Incoming = Link
+        Catch ex As IO.IOException When IO.File.Exists(Port.PortName)
+            ' A pseudo-terminal has no modem lines, which Mono's SerialPort sets on opening: it is
+            ' opened as a plain device file instead, once to write and once to read.
+            Port = Nothing
+            Link = New IO.FileStream(A(0).Trim, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
+            Incoming = New IO.FileStream(A(0).Trim, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+        End Try
+        Dim Into As New Concurrent.BlockingCollection(Of String)
+        Lines = Into
+        Dim S As IO.Stream = Incoming
+        Reader = New Threading.Thread(Sub() Read(S, Into)) With {.IsBackground = True}
+        Reader.Start()
+    End Sub
+
+    Private Sub Read(S As IO.Stream, Into As Concurrent.BlockingCollection(Of String))
+        Dim Line As New Text.StringBuilder
+        Do While Incoming Is S
+            Dim B As Integer
+            Try
+                B = S.ReadByte()
+            Catch ex As TimeoutException
+                Continue Do
+            Catch ex As Exception
+                Exit Do
+            End Try
+            If B = 10 Then
+                If Line.Length > 0 Then Into.Add(Line.ToString)
+                Line.Clear()
+            ElseIf B >= 0 AndAlso B <> 13 Then
+                Line.Append(ChrW(B))
+            End If
+        Loop
+        Into.CompleteAdding()
+    End Sub
+
+    Public Function IsOpen() As Boolean
+        Return Link IsNot Nothing
     End Function
 
     Public Sub Close()
-        If Port IsNot Nothing AndAlso Port.IsOpen Then Port.Close()
+        Dim S As IO.Stream = Link, R As IO.Stream = Incoming
+        Link = Nothing
+        Incoming = Nothing
+        If S IsNot Nothing Then S.Close()
+        If R IsNot Nothing AndAlso R IsNot S Then R.Close()
+        If Port IsNot Nothing Then Port.Close()
+        ' The reader stops within its read time-out; until then it could take what a new link reads.
+        If Reader IsNot Nothing Then Reader.Join(1000)
     End Sub
 
-    ''' <summary>Writes a line; a closed port throws InvalidOperationException.</summary>
+    ''' <summary>Writes the text as it is; a closed port throws InvalidOperationException.</summary>
+    Public Sub Write(Text As String)
+        If Link Is Nothing Then Throw New InvalidOperationException("The port is closed.")
+        Dim B() As Byte = Text.Select(Function(C) CByte(AscW(C) And 255)).ToArray
+        Link.Write(B, 0, B.Length)
+        Link.Flush()
+    End Sub
+
     Public Sub WriteLine(Line As String)
-        Port.Write(Line & vbLf)
+        Write(Line & vbLf)
     End Sub
 
-    ''' <summary>Reads one line of the answer, without its line end; "" after the time-out.</summary>
+    ''' <summary>The next line that is not empty, without its line end; "" after the time-out.</summary>
     Public Function ReadLine() As String
-        Try
-            Return Port.ReadLine().TrimEnd(ControlChars.Cr)
-        Catch ex As TimeoutException
-            Return ""
-        End Try
+        Dim Line As String = Nothing
+        If Lines IsNot Nothing AndAlso Lines.TryTake(Line, SerTimeOut) Then Return Line
+        Return ""
     End Function
 End Module
 

@@ -24,6 +24,7 @@ Partial Public Class frmImage
         tsbGenerate.Enabled = False
         ApplConst.AutoZoom = False
         tsbZoom_Click(tsbZoom, EventArgs.Empty)
+        tmrLocked.Start()
         Starting = False
     End Sub
 #End Region

@@ -56,6 +56,7 @@ Public Class frmMain
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Form(0)
+        Grbl.Connect()
     End Sub
 
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -65,6 +66,7 @@ Public Class frmMain
             My.Settings.WinSize = Size
         End If
         UpdateCfg()
+        SerPort.Close()
     End Sub
 
     Private Sub mnuExit_Click(sender As Object, e As EventArgs) Handles mnuExit.Click

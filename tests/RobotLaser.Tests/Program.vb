@@ -43,6 +43,17 @@ Public Module Program
         Return ApplConst.F_Main.FImage
     End Function
 
+    ''' <summary>Lets the forms work until Done holds, for Seconds at the most.</summary>
+    Public Function WaitFor(Done As Func(Of Boolean), Optional Seconds As Double = 5) As Boolean
+        Dim Until As Date = Now.AddSeconds(Seconds)
+        Do
+            If Done() Then Return True
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop Until Now > Until
+        Return False
+    End Function
+
     Public Sub Pump()
         For I As Integer = 1 To 5
             Application.DoEvents()

@@ -1,0 +1,142 @@
+''' <summary>
+''' The program's link to the engraver stand-in, joined to a pseudo-terminal by socat as the
+''' README says.
+''' </summary>
+<TestFixture>
+Public Class DeviceTests
+
+    Private Socat As Process
+    Private ReadOnly Received As New List(Of String)
+    Private ReadOnly Pty As String = IO.Path.Combine(IO.Path.GetTempPath(), "ttyRobotLaserTest")
+    Private F As frmImage
+
+    <OneTimeSetUp>
+    Public Sub StartStandIn()
+        Dim Info As New ProcessStartInfo("socat", "-d PTY,raw,echo=0,min=0,time=5,link=" & Pty & " EXEC:""mono " & IO.Path.Combine(Program.Dir, "GrblStandIn.exe") & """") With {.UseShellExecute = False, .RedirectStandardError = True}
+        Socat = Process.Start(Info)
+        AddHandler Socat.ErrorDataReceived, Sub(S, E)
+                                                 If E.Data IsNot Nothing AndAlso E.Data.StartsWith("> ") Then SyncLock Received : Received.Add(E.Data.Substring(2)) : End SyncLock
+                                             End Sub
+        Socat.BeginErrorReadLine()
+        Assert.That(WaitFor(Function() IO.File.Exists(Pty)), Iz.True, "socat made no pseudo-terminal")
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub StopStandIn()
+        SerPort.Close()
+        If Not Socat.HasExited Then Socat.Kill()
+    End Sub
+
+    <SetUp>
+    Public Sub Open()
+        WriteCfg("Culture=en-US", "SerTimeOut=500", "SerialPortCfg=" & Pty & ",115200,None,8,One,None")
+        Start()
+        F = Image()
+        ' The stand-in is left unlocked whatever an earlier test did.
+        Grbl.Send("$X")
+        WaitFor(Function() Got.Contains("$X"))
+        SyncLock Received : Received.Clear() : End SyncLock
+    End Sub
+
+    <TearDown>
+    Public Sub Close()
+        ApplConst.F_Main.Close()
+    End Sub
+
+    Private Function Got() As List(Of String)
+        SyncLock Received
+            Return New List(Of String)(Received)
+        End SyncLock
+    End Function
+
+    <Test>
+    Public Sub StartConnectsAndReadsVersionAndSettings()
+        Assert.That(Grbl.Connected, Iz.True)
+        Assert.That(ApplConst.FirmwareVersion, Iz.EqualTo("1.1h"))
+        Assert.That(Grbl.Grbl_1x, Iz.True)
+        Assert.That(Grbl.MaxPower, Iz.EqualTo(1000))
+        Assert.That(Grbl.GrblLaserMode, Iz.True)
+        Assert.That(Grbl.CurrParam.First(Function(P) P.P = 110).Name, Iz.EqualTo("X max rate"))
+        Assert.That(F.btnTestPosit.Enabled, Iz.True)
+    End Sub
+
+    <Test>
+    Public Sub SendStreamsEveryLineInOrderAndRepeats()
+        Dim Path As String = IO.Path.Combine(Program.Dir, "send.nc")
+        IO.File.WriteAllLines(Path, {"G21", "(a comment)", "G0 X1 Y1", "G1 X5 Y4 S300", "M5"})
+        F.LoadGCode(Path)
+        F.nudRepeat.Value = 2
+        Assert.That(F.tsbSend.Enabled, Iz.True)
+        Click(F.tsbSend)
+        Assert.That(WaitFor(Function() F.tsbSend.Enabled), Iz.True)
+        Assert.That(Got, Iz.EqualTo({"G21", "G0 X1 Y1", "G1 X5 Y4 S300", "M5", "G21", "G0 X1 Y1", "G1 X5 Y4 S300", "M5"}))
+        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("Sent 8 / 8"))
+    End Sub
+
+    <Test>
+    Public Sub PauseHoldsResumeGoesOnHaltLeavesAnAlarmThatUnlocks()
+        Dim P = F.tsbPause
+        P.Visible = True
+        Click(P)
+        Assert.That(Got, Has.Member("[feed hold]"))
+        Assert.That(Grbl.Send("G0 X3"), Iz.EqualTo(""), "no answer while held")
+        Click(P)
+        Assert.That(SerPort.ReadLine(), Iz.EqualTo("ok"))
+        Click(P)
+        F.tsbHALT.Enabled = True
+        Click(F.tsbHALT)
+        Assert.That(Field(F, "Break"), Iz.True)
+        Assert.That(Got, Has.Member("[reset]"))
+        Assert.That(WaitFor(Function() SerPort.ReadLine() = "ALARM:3"), Iz.True)
+        Assert.That(Grbl.Send("G0 X4"), Iz.EqualTo("error:9"))
+        Run(F, "tmrLocked_Tick", Nothing, EventArgs.Empty)
+        Assert.That(F.tsbUnLock.BackColor, Iz.EqualTo(Color.Red))
+        Click(F.tsbUnLock)
+        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("$X : ok"))
+        Assert.That(Grbl.State(), Iz.EqualTo("Idle"))
+    End Sub
+
+    <Test>
+    Public Sub SettingIsChangedAndReadBack()
+        Assert.That(Grbl.Send("$30=500"), Iz.EqualTo("ok"))
+        Grbl.ReadParams()
+        Assert.That(Grbl.MaxPower, Iz.EqualTo(500))
+        Assert.That(Grbl.Send("$RST=$"), Iz.EqualTo("ok"))
+        Grbl.ReadParams()
+        Assert.That(Grbl.MaxPower, Iz.EqualTo(1000))
+    End Sub
+
+    <Test>
+    Public Sub FrameAndMovesGoToTheirPlaces()
+        Dim Path As String = IO.Path.Combine(Program.Dir, "frame.nc")
+        IO.File.WriteAllLines(Path, {"G0 X2 Y3", "G1 X12 Y8 S100"})
+        F.LoadGCode(Path)
+        Click(F.tsbCornice)
+        Assert.That(Got.Where(Function(L) L.StartsWith("G0")).ToList, Iz.EqualTo({"G0 X2 Y3", "G0 X12 Y3", "G0 X12 Y8", "G0 X2 Y8", "G0 X2 Y3"}))
+        Field(F, "txtRefX").Text = "7"
+        Field(F, "txtRefY").Text = "9.5"
+        Click(F.btnRef)
+        Assert.That(Got.Last, Iz.EqualTo("G0 X7 Y9.5"))
+        ApplConst.OriginX = 4
+        Click(F.btnTestPosit)
+        Assert.That(Got.Last, Iz.EqualTo("G0 X4 Y0"))
+    End Sub
+
+    <Test>
+    Public Sub ErrorAnswerAndClosedPortAreReported()
+        Dim Path As String = IO.Path.Combine(Program.Dir, "bad.nc")
+        IO.File.WriteAllLines(Path, {"G0 X1 Y1", "FOO", "G1 X2 Y2"})
+        F.LoadGCode(Path)
+        Click(F.tsbSend)
+        Assert.That(WaitFor(Function() F.tsbSend.Enabled), Iz.True)
+        Assert.That(WaitFor(Function() ApplConst.F_Main.stbPanelInfo.Text = "FOO : error:20"), Iz.True)
+        SerPort.Close()
+        Click(F.tsbSend)
+        Assert.That(WaitFor(Function() ApplConst.F_Main.stbPanelInfo.Text.StartsWith("Send: ")), Iz.True)
+        SerialPortCfg = "/nonexistent/tty,115200,None,8,One,None"
+        Assert.That(Grbl.Connect(), Iz.EqualTo(""))
+        Assert.That(Grbl.Connected Or Grbl.LastError = "", Iz.False)
+        Assert.That(F.btnRef.Visible, Iz.False)
+    End Sub
+
+End Class
