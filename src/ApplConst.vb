@@ -92,6 +92,8 @@ Public Module ApplConst
     Public Histeresis As Single
     Public ArcResol As Single
     Public ArcApprox As Boolean
+    ''' <summary>avrdude's programmer for flashing: "arduino" for a board's boot loader, "dryrun" where none answers.</summary>
+    Public FlashProgrammer As String
 
     Private Cfg As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
 
@@ -176,13 +178,15 @@ Public Module ApplConst
         Histeresis = GetN("Histeresis", 8)
         ArcResol = GetN("ArcResol", 0.5)
         ArcApprox = GetB("ArcApprox", True)
+        FlashProgrammer = GetS("FlashProgrammer", "arduino")
+        Grbl.GrblDynamicPower = GetB("GrblDynamicPower", True)
         Source.Marlin.LaserMode = GetB("LaserMode", True)
         Source.Marlin.M106Std = GetB("M106Std", True)
         Source.Marlin.Z0 = GetN("Z0", 0)
         Source.Marlin.Z255 = GetN("Z255", 0)
         Source.Marlin.ZFocus = GetN("ZFocus", 0)
         SerPort.SerialPortCfg = GetS("SerialPortCfg", "COM1,115200,None,8,One,None")
-        SerPort.SerTimeOut = GetN("SerTimeOut", 2000)
+        SerPort.SerTimeOut = CSng(GetN("SerTimeOut", 2))
     End Sub
 
     ''' <summary>Writes the configuration back to its file.</summary>
@@ -227,6 +231,8 @@ Public Module ApplConst
         Put("Histeresis", Histeresis)
         Put("ArcResol", ArcResol)
         Put("ArcApprox", ArcApprox)
+        Put("FlashProgrammer", FlashProgrammer)
+        Put("GrblDynamicPower", Grbl.GrblDynamicPower)
         Put("LaserMode", Source.Marlin.LaserMode)
         Put("M106Std", Source.Marlin.M106Std)
         Put("Z0", Source.Marlin.Z0)

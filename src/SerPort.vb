@@ -6,8 +6,8 @@ Imports System.IO.Ports
 ''' </summary>
 Public Module SerPort
     Public SerialPortCfg As String = ""
-    ''' <summary>Read time-out in ms.</summary>
-    Public SerTimeOut As Integer = 2000
+    ''' <summary>Read time-out in seconds.</summary>
+    Public SerTimeOut As Single = 2
     Private Port As SerialPort
     Private Link As IO.Stream
     Private Incoming As IO.Stream
@@ -90,7 +90,7 @@ Public Module SerPort
     ''' <summary>The next line that is not empty, without its line end; "" after the time-out.</summary>
     Public Function ReadLine() As String
         Dim Line As String = Nothing
-        If Lines IsNot Nothing AndAlso Lines.TryTake(Line, SerTimeOut) Then Return Line
+        If Lines IsNot Nothing AndAlso Lines.TryTake(Line, CInt(SerTimeOut * 1000)) Then Return Line
         Return ""
     End Function
 End Module

@@ -10,6 +10,9 @@ Public Class frmMain
     Friend stbPanelVersion As New ToolStripStatusLabel
     Friend WithEvents mnuMain As New MenuStrip
     Friend WithEvents mnuExit As New ToolStripMenuItem("Exit")
+    Friend WithEvents mnuOptions As New ToolStripMenuItem("Options...")
+    Friend WithEvents mnuColor As New ToolStripMenuItem("Colours...")
+    Friend WithEvents mnuAbout As New ToolStripMenuItem("About...")
     Private pnlHost As New Panel With {.Dock = DockStyle.Fill}
     Public FImage As frmImage
 
@@ -20,6 +23,8 @@ Public Class frmMain
         Size = New Size(1024, 740)
         stbStatus.Items.AddRange(New ToolStripItem() {stbPanelInfo, stbPanelVersion})
         mnuMain.Items.Add(New ToolStripMenuItem("File", Nothing, mnuExit))
+        mnuMain.Items.Add(New ToolStripMenuItem("Tools", Nothing, mnuOptions, mnuColor))
+        mnuMain.Items.Add(New ToolStripMenuItem("Help", Nothing, mnuAbout))
         Controls.Add(pnlHost)
         Controls.Add(stbStatus)
         Controls.Add(mnuMain)
@@ -67,6 +72,25 @@ Public Class frmMain
         End If
         UpdateCfg()
         SerPort.Close()
+    End Sub
+
+    Private Sub mnuOptions_Click(sender As Object, e As EventArgs) Handles mnuOptions.Click
+        Using F As New frmOptions
+            F.ShowDialog()
+        End Using
+    End Sub
+
+    ''' <summary>The colour chosen and its power go to the status bar.</summary>
+    Private Sub mnuColor_Click(sender As Object, e As EventArgs) Handles mnuColor.Click
+        Using F As New frmColor
+            If F.ShowDialog() = DialogResult.OK Then Info("Colour " & F.Clr.Name & " : " & F.Pwr.ToString & " %")
+        End Using
+    End Sub
+
+    Private Sub mnuAbout_Click(sender As Object, e As EventArgs) Handles mnuAbout.Click
+        Using F As New frmAbout
+            F.ShowDialog()
+        End Using
     End Sub
 
     Private Sub mnuExit_Click(sender As Object, e As EventArgs) Handles mnuExit.Click

@@ -29,7 +29,7 @@ Public Class DeviceTests
 
     <SetUp>
     Public Sub Open()
-        WriteCfg("Culture=en-US", "SerTimeOut=500", "SerialPortCfg=" & Pty & ",115200,None,8,One,None")
+        WriteCfg("Culture=en-US", "SerTimeOut=0.5", "SerialPortCfg=" & Pty & ",115200,None,8,One,None")
         Start()
         F = Image()
         ' The stand-in is left unlocked whatever an earlier test did.

@@ -54,6 +54,28 @@ Public Module Program
         Return False
     End Function
 
+    ''' <summary>
+    ''' Acts on the first shown form of type T from a timer, as a user does while it is modal; a
+    ''' failure closes it and is kept in DialogError.
+    ''' </summary>
+    Public Sub OnDialog(Of T As Form)(Act As Action(Of T))
+        Dim Tm As New Timer With {.Interval = 100}
+        AddHandler Tm.Tick, Sub()
+                                Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(X) X.Visible)
+                                If F Is Nothing Then Return
+                                Tm.Stop()
+                                Try
+                                    Act(F)
+                                Catch ex As Exception
+                                    DialogError = ex
+                                    F.Close()
+                                End Try
+                            End Sub
+        Tm.Start()
+    End Sub
+
+    Public DialogError As Exception
+
     Public Sub Pump()
         For I As Integer = 1 To 5
             Application.DoEvents()
