@@ -4,11 +4,15 @@
 ''' </summary>
 <TestFixture>
 Public Class DeviceTests
+    Inherits ProgramFixture
 
     Private Socat As Process
     Private ReadOnly Received As New List(Of String)
-    Private ReadOnly Pty As String = IO.Path.Combine(IO.Path.GetTempPath(), "ttyRobotLaserTest")
-    Private F As frmImage
+    Private Shared ReadOnly Pty As String = IO.Path.Combine(IO.Path.GetTempPath(), "ttyRobotLaserTest")
+
+    Public Sub New()
+        MyBase.New("SerTimeOut=0.5", "SerialPortCfg=" & Pty & ",115200,None,8,One,None")
+    End Sub
 
     <OneTimeSetUp>
     Public Sub StartStandIn()
@@ -29,18 +33,10 @@ Public Class DeviceTests
 
     <SetUp>
     Public Sub Open()
-        WriteCfg("Culture=en-US", "SerTimeOut=0.5", "SerialPortCfg=" & Pty & ",115200,None,8,One,None")
-        Start()
-        F = Image()
         ' The stand-in is left unlocked whatever an earlier test did.
         Grbl.Send("$X")
         WaitFor(Function() Got.Contains("$X"))
         SyncLock Received : Received.Clear() : End SyncLock
-    End Sub
-
-    <TearDown>
-    Public Sub Close()
-        ApplConst.F_Main.Close()
     End Sub
 
     Private Function Got() As List(Of String)

@@ -1,18 +1,6 @@
 <TestFixture>
 Public Class DialogTests
-
-    <SetUp>
-    Public Sub Open()
-        WriteCfg("Culture=en-US")
-        Start()
-        DialogError = Nothing
-    End Sub
-
-    <TearDown>
-    Public Sub Close()
-        ApplConst.F_Main.Close()
-        Assert.That(DialogError, Iz.Null)
-    End Sub
+    Inherits ProgramFixture
 
     <Test>
     Public Sub AboutShowsVersionBitsAndTheUnregisteredLicence()

@@ -1,7 +1,6 @@
 <TestFixture>
 Public Class DxfTests
-
-    Private F As frmImage
+    Inherits ProgramFixture
 
     ''' <summary>
     ''' Two layers: on Cut a line, an arc and a closed polyline with one bulge; on Mark a circle, an
@@ -25,16 +24,8 @@ Public Class DxfTests
 
     <SetUp>
     Public Sub Open()
-        WriteCfg("Culture=en-US")
-        Start()
-        F = Image()
         F.LoadFile(Drawing())
         Pump()
-    End Sub
-
-    <TearDown>
-    Public Sub Close()
-        ApplConst.F_Main.Close()
     End Sub
 
     <Test>

@@ -1,7 +1,10 @@
 <TestFixture>
 Public Class GCodeTests
+    Inherits ProgramFixture
 
-    Private F As frmImage
+    Public Sub New()
+        MyBase.New("Resolution=1")
+    End Sub
 
     ''' <summary>4 x 2 pixels: the top row black, black, black, white; the bottom row white, grey, grey, white.</summary>
     Private Shared Function Greys() As String
@@ -15,18 +18,6 @@ Public Class GCodeTests
         B.Save(Path, Imaging.ImageFormat.Png)
         Return Path
     End Function
-
-    <SetUp>
-    Public Sub Open()
-        WriteCfg("Culture=en-US", "Resolution=1")
-        Start()
-        F = Image()
-    End Sub
-
-    <TearDown>
-    Public Sub Close()
-        ApplConst.F_Main.Close()
-    End Sub
 
     Private Function Code() As List(Of String)
         Return CType(Field(F, "GCode"), List(Of String)).Select(Function(L) L.Trim).ToList

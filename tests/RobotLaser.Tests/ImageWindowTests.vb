@@ -1,7 +1,6 @@
 <TestFixture>
 Public Class ImageWindowTests
-
-    Private F As frmImage
+    Inherits ProgramFixture
 
     ''' <summary>A 20 x 10 picture: black, with a red pixel at 1,1 and a white column at x = 19.</summary>
     Public Shared Function Picture() As String
@@ -20,16 +19,8 @@ Public Class ImageWindowTests
 
     <SetUp>
     Public Sub Open()
-        WriteCfg("Culture=en-US")
-        Start()
-        F = Image()
         F.LoadFile(Picture())
         Pump()
-    End Sub
-
-    <TearDown>
-    Public Sub Close()
-        ApplConst.F_Main.Close()
     End Sub
 
     ''' <summary>A control that the form keeps private.</summary>

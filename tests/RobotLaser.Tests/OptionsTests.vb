@@ -1,17 +1,9 @@
 <TestFixture>
 Public Class OptionsTests
+    Inherits ProgramFixture
 
-    <SetUp>
-    Public Sub Open()
-        WriteCfg("Culture=en-US", "Curves=Soft : 255 : 250 : 240 : 200 : 150 : 100 : 60 : 20 : 0")
-        Start()
-        DialogError = Nothing
-    End Sub
-
-    <TearDown>
-    Public Sub Close()
-        If ApplConst.F_Main IsNot Nothing Then ApplConst.F_Main.Close()
-        Assert.That(DialogError, Iz.Null)
+    Public Sub New()
+        MyBase.New("Curves=Soft : 255 : 250 : 240 : 200 : 150 : 100 : 60 : 20 : 0")
     End Sub
 
     ''' <summary>Opens Options from the main window's menu and acts on it until it closes.</summary>

@@ -105,3 +105,27 @@ Public Module Program
         Pump()
     End Sub
 End Module
+
+''' <summary>Starts the program before each test with its configuration lines, and closes it after.</summary>
+Public MustInherit Class ProgramFixture
+    Protected F As frmImage
+    Private ReadOnly Cfg() As String
+
+    Protected Sub New(ParamArray Cfg() As String)
+        Me.Cfg = {"Culture=en-US"}.Concat(Cfg).ToArray
+    End Sub
+
+    <SetUp>
+    Public Sub StartProgram()
+        WriteCfg(Cfg)
+        Start()
+        F = Image()
+        DialogError = Nothing
+    End Sub
+
+    <TearDown>
+    Public Sub CloseProgram()
+        If ApplConst.F_Main IsNot Nothing Then ApplConst.F_Main.Close()
+        Assert.That(DialogError, Iz.Null)
+    End Sub
+End Class
