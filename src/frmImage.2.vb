@@ -238,6 +238,9 @@ Partial Public Class frmImage
                 DXF_Lib.ArcArray(ID).A1 = Deg2Rad(DeltaA)
                 DeltaA = (Rad2Deg(DXF_Lib.ArcArray(ID).A2) + Delta + 360) Mod 360
                 DXF_Lib.ArcArray(ID).A2 = Deg2Rad(DeltaA)
+                ' A mirror reverses the sweep: it runs from the mirrored end to the mirrored start.
+                If (NewFlip And FlipMode.Horiz) <> 0 Then Mirror(DXF_Lib.ArcArray(ID).A1, DXF_Lib.ArcArray(ID).A2, Math.PI)
+                If (NewFlip And FlipMode.Vert) <> 0 Then Mirror(DXF_Lib.ArcArray(ID).A1, DXF_Lib.ArcArray(ID).A2, 0)
             End If
 
         Next
@@ -260,6 +263,9 @@ Partial Public Class frmImage
                 Modified = FlipHV(Center, Modified, NewFlip)
                 DXF_Lib.EllipseArray(ID).xM = Modified.X
                 DXF_Lib.EllipseArray(ID).yM = Modified.Y
+                ' Each mirror runs the ellipse's parameter backwards.
+                If (NewFlip And FlipMode.Horiz) <> 0 Then Mirror(DXF_Lib.EllipseArray(ID).A1, DXF_Lib.EllipseArray(ID).A2, 0)
+                If (NewFlip And FlipMode.Vert) <> 0 Then Mirror(DXF_Lib.EllipseArray(ID).A1, DXF_Lib.EllipseArray(ID).A2, 0)
             End If
 
         Next

@@ -98,6 +98,13 @@ Partial Public Class frmImage
 #End Region
 
 #Region "Rotate and flip"
+    ''' <summary>A sweep A1 to A2 (radians) mirrored across the angle Across: from the mirrored end to the mirrored start.</summary>
+    Private Shared Sub Mirror(ByRef A1 As Single, ByRef A2 As Single, Across As Double)
+        Dim Start As Double = Across - A2, Finish As Double = Across - A1
+        A1 = CSng(If(Start < 0, Start + 2 * Math.PI, Start))
+        A2 = CSng(If(Finish < 0, Finish + 2 * Math.PI, Finish))
+    End Sub
+
     ''' <summary>
     ''' A turned copy: under Mono a bitmap that was drawn on ignores a flip in place, while a copy
     ''' of its pixels takes it.

@@ -103,6 +103,30 @@ Public Class DeviceTests
     End Sub
 
     <Test>
+    Public Sub OptionsTestTheLinkAndReadAndWriteTheControllerSettings()
+        Dim Welcome As String = "", Green As Boolean, Rows As Integer
+        OnDialog(Of frmOptions)(Sub(O)
+                                    Field(O, "btnTest").PerformClick()
+                                    Welcome = Field(O, "rtbResponse").Text
+                                    Green = Field(O, "picGreen").Visible
+                                    Field(O, "tabOptions").SelectedTab = Field(O, "tcSetup")
+                                    Field(O, "btnLoadParam").PerformClick()
+                                    Dim G As DataGridView = Field(O, "dgvParam")
+                                    Rows = G.Rows.Count
+                                    G.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(3).Value) = "$30").Cells(2).Value = "600"
+                                    Field(O, "btnSaveParam").PerformClick()
+                                    O.btnCancel.PerformClick()
+                                End Sub)
+        Click(ApplConst.F_Main.mnuOptions)
+        Assert.That(Welcome, Does.StartWith("Grbl 1.1h"))
+        Assert.That(Green, Iz.True)
+        Assert.That(Rows, Iz.EqualTo(34))
+        Assert.That(Got, Has.Member("$30=600"))
+        Assert.That(Grbl.MaxPower, Iz.EqualTo(600))
+        Assert.That(Grbl.Send("$RST=$"), Iz.EqualTo("ok"))
+    End Sub
+
+    <Test>
     Public Sub FrameAndMovesGoToTheirPlaces()
         Dim Path As String = IO.Path.Combine(Program.Dir, "frame.nc")
         IO.File.WriteAllLines(Path, {"G0 X2 Y3", "G1 X12 Y8 S100"})

@@ -70,6 +70,8 @@ Public Class DxfTests
         Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(-100000))
         Assert.That(DXF_Lib.VertexArray(0).B, Iz.EqualTo(-1))
         Assert.That({DXF_Lib.MinX, DXF_Lib.MaxX}, Iz.EqualTo({-230000, 0}))
+        ' The arc from 0 to 90 degrees, mirrored, runs from 90 to 180.
+        Assert.That({DXF_Lib.ArcArray(0).A1, DXF_Lib.ArcArray(0).A2}, Iz.EqualTo({Math.PI / 2, Math.PI}).Within(0.0001))
         Click(F.tsbFlipHor)
         Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(100000))
         Click(F.tsbReload)
