@@ -96,12 +96,6 @@ Public Module DXF_Lib
         Return Rad * 180 / Math.PI
     End Function
 
-    Public Sub Swap(ByRef A As Long, ByRef B As Long)
-        Dim T As Long = A
-        A = B
-        B = T
-    End Sub
-
     ''' <summary>Angle in degrees of the point x1, y1 seen from x2, y2.</summary>
     Public Function Angle(x1 As Double, y1 As Double, x2 As Double, y2 As Double) As Double
         Return Rad2Deg(Math.Atan2(y1 - y2, x1 - x2))

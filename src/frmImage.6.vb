@@ -6,10 +6,9 @@ Partial Public Class frmImage
 
 #Region "Form"
     Private Sub frmImage_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Starting = True
-        txtWidth.Text = ImgWidth.ToString
-        txtHeight.Text = ImgHeight.ToString
-        txtRes.Text = Resolution.ToString.Replace(",", ".")
+        txtWidth.Text = Normalize(ImgWidth.ToString)
+        txtHeight.Text = Normalize(ImgHeight.ToString)
+        txtRes.Text = Normalize(Resolution.ToString)
         txtSoglia.Text = tbSoglia.Value.ToString
         nudMaxSpeed.Value = Math.Max(nudMaxSpeed.Minimum, Math.Min(nudMaxSpeed.Maximum, ApplConst.MaxSpeed))
         chkOverride_CheckedChanged(chkOverride, EventArgs.Empty)
@@ -25,7 +24,6 @@ Partial Public Class frmImage
         ApplConst.AutoZoom = False
         tsbZoom_Click(tsbZoom, EventArgs.Empty)
         tmrLocked.Start()
-        Starting = False
     End Sub
 #End Region
 
@@ -58,8 +56,8 @@ Partial Public Class frmImage
                 ApplConst.LoadedImage = New Bitmap(Img)
             End Using
             Ratio = ApplConst.LoadedImage.Width / ApplConst.LoadedImage.Height
-            txtWidth.Text = Math.Round(ApplConst.LoadedImage.Width * Resolution, 2).ToString
-            txtHeight.Text = Math.Round(ApplConst.LoadedImage.Height * Resolution, 2).ToString
+            txtWidth.Text = Normalize(Math.Round(ApplConst.LoadedImage.Width * Resolution, 2).ToString)
+            txtHeight.Text = Normalize(Math.Round(ApplConst.LoadedImage.Height * Resolution, 2).ToString)
             ResetImage()
             tsbGenerate.Enabled = True
         End If
@@ -70,8 +68,8 @@ Partial Public Class frmImage
 
     ''' <summary>The drawing's size in mm, one drawing unit a mm.</summary>
     Private Sub ShowDXFSize()
-        txtWidth.Text = ((DXF_Lib.MaxX - DXF_Lib.MinX) / DXF_Lib.Units).ToString
-        txtHeight.Text = ((DXF_Lib.MaxY - DXF_Lib.MinY) / DXF_Lib.Units).ToString
+        txtWidth.Text = Normalize(((DXF_Lib.MaxX - DXF_Lib.MinX) / DXF_Lib.Units).ToString)
+        txtHeight.Text = Normalize(((DXF_Lib.MaxY - DXF_Lib.MinY) / DXF_Lib.Units).ToString)
         If DXF_Lib.MaxY > DXF_Lib.MinY Then Ratio = (DXF_Lib.MaxX - DXF_Lib.MinX) / (DXF_Lib.MaxY - DXF_Lib.MinY)
         DXF_Lib.DXF_Scale = 1
         DimRefresh()
