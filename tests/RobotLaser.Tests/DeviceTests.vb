@@ -16,6 +16,7 @@ Public Class DeviceTests
 
     <OneTimeSetUp>
     Public Sub StartStandIn()
+        IO.File.Delete(Pty)
         Dim Info As New ProcessStartInfo("socat", "-d PTY,raw,echo=0,min=0,time=5,link=" & Pty & " EXEC:""mono " & IO.Path.Combine(Program.Dir, "GrblStandIn.exe") & """") With {.UseShellExecute = False, .RedirectStandardError = True}
         Socat = Process.Start(Info)
         AddHandler Socat.ErrorDataReceived, Sub(S, E)
