@@ -24,6 +24,14 @@ Public Class DeviceTests
                                              End Sub
         Socat.BeginErrorReadLine()
         Assert.That(WaitFor(Function() IO.File.Exists(Pty)), Iz.True, "socat made no pseudo-terminal")
+        ' Waits for the stand-in to answer a reset, however long it takes to start.
+        SerialPortCfg = Pty & ",115200,None,8,One,None"
+        SerPort.Open()
+        Assert.That(WaitFor(Function()
+                                SerPort.Write(Chr(24))
+                                Return SerPort.ReadLine().StartsWith("Grbl")
+                            End Function, 20), Iz.True, "the stand-in does not answer")
+        SerPort.Close()
     End Sub
 
     <OneTimeTearDown>
@@ -39,6 +47,12 @@ Public Class DeviceTests
         WaitFor(Function() Got.Contains("$X"))
         SyncLock Received : Received.Clear() : End SyncLock
     End Sub
+
+    ''' <summary>The lines the stand-in took, once Done holds of them (they come in on their own time).</summary>
+    Private Function Got(Optional Done As Func(Of List(Of String), Boolean) = Nothing) As List(Of String)
+        If Done IsNot Nothing Then WaitFor(Function() Done(Got()))
+        Return Got()
+    End Function
 
     Private Function Got() As List(Of String)
         SyncLock Received
@@ -66,7 +80,7 @@ Public Class DeviceTests
         Assert.That(F.tsbSend.Enabled, Iz.True)
         Click(F.tsbSend)
         Assert.That(WaitFor(Function() F.tsbSend.Enabled), Iz.True)
-        Assert.That(Got, Iz.EqualTo({"G21", "G0 X1 Y1", "G1 X5 Y4 S300", "M5", "G21", "G0 X1 Y1", "G1 X5 Y4 S300", "M5"}))
+        Assert.That(Got(Function(L) L.Count >= 8), Iz.EqualTo({"G21", "G0 X1 Y1", "G1 X5 Y4 S300", "M5", "G21", "G0 X1 Y1", "G1 X5 Y4 S300", "M5"}))
         Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("Sent 8 / 8"))
     End Sub
 
@@ -75,7 +89,7 @@ Public Class DeviceTests
         Dim P = F.tsbPause
         P.Visible = True
         Click(P)
-        Assert.That(Got, Has.Member("[feed hold]"))
+        Assert.That(Got(Function(L) L.Contains("[feed hold]")), Has.Member("[feed hold]"))
         Assert.That(Grbl.Send("G0 X3"), Iz.EqualTo(""), "no answer while held")
         Click(P)
         Assert.That(SerPort.ReadLine(), Iz.EqualTo("ok"))
@@ -83,7 +97,7 @@ Public Class DeviceTests
         F.tsbHALT.Enabled = True
         Click(F.tsbHALT)
         Assert.That(Field(F, "Break"), Iz.True)
-        Assert.That(Got, Has.Member("[reset]"))
+        Assert.That(Got(Function(L) L.Contains("[reset]")), Has.Member("[reset]"))
         Assert.That(WaitFor(Function() SerPort.ReadLine() = "ALARM:3"), Iz.True)
         Assert.That(Grbl.Send("G0 X4"), Iz.EqualTo("error:9"))
         Run(F, "tmrLocked_Tick", Nothing, EventArgs.Empty)
@@ -122,7 +136,7 @@ Public Class DeviceTests
         Assert.That(Welcome, Does.StartWith("Grbl 1.1h"))
         Assert.That(Green, Iz.True)
         Assert.That(Rows, Iz.EqualTo(34))
-        Assert.That(Got, Has.Member("$30=600"))
+        Assert.That(Got(Function(L) L.Contains("$30=600")), Has.Member("$30=600"))
         Assert.That(Grbl.MaxPower, Iz.EqualTo(600))
         Assert.That(Grbl.Send("$RST=$"), Iz.EqualTo("ok"))
     End Sub
@@ -133,14 +147,14 @@ Public Class DeviceTests
         IO.File.WriteAllLines(Path, {"G0 X2 Y3", "G1 X12 Y8 S100"})
         F.LoadGCode(Path)
         Click(F.tsbCornice)
-        Assert.That(Got.Where(Function(L) L.StartsWith("G0")).ToList, Iz.EqualTo({"G0 X2 Y3", "G0 X12 Y3", "G0 X12 Y8", "G0 X2 Y8", "G0 X2 Y3"}))
+        Assert.That(Got(Function(L) L.Count >= 5).Where(Function(L) L.StartsWith("G0")).ToList, Iz.EqualTo({"G0 X2 Y3", "G0 X12 Y3", "G0 X12 Y8", "G0 X2 Y8", "G0 X2 Y3"}))
         Field(F, "txtRefX").Text = "7"
         Field(F, "txtRefY").Text = "9.5"
         Click(F.btnRef)
-        Assert.That(Got.Last, Iz.EqualTo("G0 X7 Y9.5"))
+        Assert.That(Got(Function(L) L.LastOrDefault = "G0 X7 Y9.5").Last, Iz.EqualTo("G0 X7 Y9.5"))
         ApplConst.OriginX = 4
         Click(F.btnTestPosit)
-        Assert.That(Got.Last, Iz.EqualTo("G0 X4 Y0"))
+        Assert.That(Got(Function(L) L.LastOrDefault = "G0 X4 Y0").Last, Iz.EqualTo("G0 X4 Y0"))
     End Sub
 
     <Test>
