@@ -227,6 +227,7 @@ Partial Public Class frmImage
             If P.Length < 7 Then Continue For
             Menu.Items.Add(P(0).Trim, Nothing, Sub() SetParam(P(0).Trim, CInt(Val(P(1))), CLng(Val(P(2))), CInt(Val(P(3))), CInt(Val(P(4))), CInt(Val(P(5))), CInt(Val(P(6)))))
         Next
+        btnProfiles.ContextMenuStrip = Menu
         Menu.Show(btnProfiles, New Point(0, btnProfiles.Height))
     End Sub
 #End Region

@@ -80,6 +80,37 @@ Public Class GCodeTests
     End Sub
 
     <Test>
+    Public Sub ViewDrawsTheCodeAndViewRasterShowsThePicture()
+        F.LoadFile(Greys())
+        Click(F.tsbGenerate)
+        Click(F.tsbViewGCode)
+        Dim V As frmView = Application.OpenForms.OfType(Of frmView).Single
+        Dim B As Bitmap = CType(V.picView.Image, Bitmap)
+        ' The top row burns at full power: pure blue.
+        Assert.That(B.GetPixel(2, 0).ToArgb, Iz.EqualTo(Color.FromArgb(255, 0, 0, 255).ToArgb))
+        V.Close()
+        Click(F.tsbViewRaster)
+        Assert.That(F.picImage.Image.Size, Iz.EqualTo(New Size(4, 2)))
+    End Sub
+
+    <Test>
+    Public Sub OverrideFieldsSpeedRangeAndProfiles()
+        Assert.That(F.txtPowerAbs.Enabled, Iz.False)
+        F.chkOverride.Checked = True
+        Assert.That(F.txtPowerAbs.Enabled And F.rbSlow.Enabled, Iz.True)
+        F.txtSpeedAbs.Text = "2600"
+        F.rbSlow.Checked = True
+        Assert.That(F.txtSpeedAbs.Text, Iz.EqualTo("2000"))
+        ApplConst.Profiles = New List(Of String) From {"Oak : 900 : 2500 : 3 : 4 : 5 : 6"}
+        Click(F.btnProfiles)
+        F.btnProfiles.ContextMenuStrip.Items(0).PerformClick()
+        Pump()
+        Assert.That({F.lblProfilo.Text, F.txtPowerAbs.Text, F.txtSpeedAbs.Text, Field(F, "txtRefX").Text}, Iz.EqualTo({"Oak", "900", "2500", "5"}))
+        Assert.That(F.rbFast.Checked, Iz.True)
+        Assert.That({F.nudRepeat.Value, F.nudPace.Value}, Iz.EqualTo({3, 4}))
+    End Sub
+
+    <Test>
     Public Sub DrawingGivesPathsAtTheirLayersPower()
         F.LoadFile(DxfTests.Drawing())
         Click(F.tsbGenerate)
