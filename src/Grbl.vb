@@ -35,7 +35,8 @@ Public Module Grbl
 
     ''' <summary>
     ''' Opens the configured port, resets the controller and reads its welcome line into
-    ''' FirmwareVersion and Grbl_1x, then its settings; sets Connected and tells the main window.
+    ''' FirmwareGRBL, FirmwareVersion and Grbl_1x, then its settings; sets Connected and tells the
+    ''' main window.
     ''' Returns the welcome line, or "" when nothing answered.
     ''' </summary>
     Public Function Connect() As String
@@ -48,6 +49,7 @@ Public Module Grbl
                 Dim Line As String = SerPort.ReadLine()
                 If Line = "" OrElse Line.StartsWith("Grbl") OrElse Line.Contains("Marlin") Then Welcome = Line : Exit Do
             Loop
+            If Welcome <> "" Then FirmwareGRBL = Welcome.StartsWith("Grbl")
             If Welcome.StartsWith("Grbl") Then
                 FirmwareVersion = Welcome.Split(" "c)(1)
                 Grbl_1x = FirmwareVersion.StartsWith("1.")

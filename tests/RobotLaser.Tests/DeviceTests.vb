@@ -64,6 +64,7 @@ Public Class DeviceTests
     Public Sub StartConnectsAndReadsVersionAndSettings()
         Assert.That(Grbl.Connected, Iz.True)
         Assert.That(ApplConst.FirmwareVersion, Iz.EqualTo("1.1h"))
+        Assert.That(ApplConst.FirmwareGRBL, Iz.True)
         Assert.That(Grbl.Grbl_1x, Iz.True)
         Assert.That(Grbl.MaxPower, Iz.EqualTo(1000))
         Assert.That(Grbl.GrblLaserMode, Iz.True)
