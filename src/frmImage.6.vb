@@ -231,15 +231,19 @@ Partial Public Class frmImage
 #End Region
 
 #Region "Picture"
-    ''' <summary>Keeps the point last clicked, in mm from the picture's lower left corner.</summary>
+    ''' <summary>Where the picture stands in its box: fitted and centred when zoomed, else at the top left, a pixel a pixel.</summary>
+    Private Function Shown() As RectangleF
+        If picImage.SizeMode <> PictureBoxSizeMode.Zoom Then Return New RectangleF(PointF.Empty, picImage.Image.Size)
+        Dim Sc As Single = Math.Min(picImage.Width / picImage.Image.Width, picImage.Height / picImage.Image.Height)
+        Return New RectangleF((picImage.Width - picImage.Image.Width * Sc) / 2, (picImage.Height - picImage.Image.Height * Sc) / 2, picImage.Image.Width * Sc, picImage.Image.Height * Sc)
+    End Function
+
+    ''' <summary>Keeps the point last clicked, in pixels from the picture's lower left corner, and shows it in mm.</summary>
     Private Sub picImage_MouseDown(sender As Object, e As MouseEventArgs) Handles picImage.MouseDown
         If picImage.Image Is Nothing Then Exit Sub
-        Dim Sc As Single = 1
-        If picImage.SizeMode = PictureBoxSizeMode.Zoom Then Sc = Math.Min(picImage.Width / picImage.Image.Width, picImage.Height / picImage.Image.Height)
-        Dim Ox As Single = (picImage.Width - picImage.Image.Width * Sc) / 2, Oy As Single = (picImage.Height - picImage.Image.Height * Sc) / 2
-        If picImage.SizeMode <> PictureBoxSizeMode.Zoom Then Ox = 0 : Oy = 0
-        LastClick.X = CInt((e.X - Ox) / Sc)
-        LastClick.Y = CInt(picImage.Image.Height - (e.Y - Oy) / Sc)
+        Dim R As RectangleF = Shown()
+        LastClick.X = CInt((e.X - R.X) * picImage.Image.Width / R.Width)
+        LastClick.Y = CInt((R.Bottom - e.Y) * picImage.Image.Height / R.Height)
         txtCoord.Text = "X " & Format(LastClick.X * Resolution, "0.0") & " Y " & Format(LastClick.Y * Resolution, "0.0")
     End Sub
 
@@ -250,11 +254,8 @@ Partial Public Class frmImage
     ''' <summary>Marks the point last clicked with a small cross.</summary>
     Private Sub picImage_Paint(sender As Object, e As PaintEventArgs) Handles picImage.Paint
         If picImage.Image Is Nothing OrElse txtCoord.Text = "" Then Exit Sub
-        Dim Sc As Single = 1
-        If picImage.SizeMode = PictureBoxSizeMode.Zoom Then Sc = Math.Min(picImage.Width / picImage.Image.Width, picImage.Height / picImage.Image.Height)
-        Dim Ox As Single = If(picImage.SizeMode = PictureBoxSizeMode.Zoom, (picImage.Width - picImage.Image.Width * Sc) / 2, 0)
-        Dim Oy As Single = If(picImage.SizeMode = PictureBoxSizeMode.Zoom, (picImage.Height - picImage.Image.Height * Sc) / 2, 0)
-        Dim X As Single = Ox + LastClick.X * Sc, Y As Single = Oy + (picImage.Image.Height - LastClick.Y) * Sc
+        Dim R As RectangleF = Shown()
+        Dim X As Single = R.X + LastClick.X * R.Width / picImage.Image.Width, Y As Single = R.Bottom - LastClick.Y * R.Height / picImage.Image.Height
         e.Graphics.DrawLine(Pens.Red, X - 5, Y, X + 5, Y)
         e.Graphics.DrawLine(Pens.Red, X, Y - 5, X, Y + 5)
     End Sub

@@ -77,7 +77,7 @@ Partial Public Class frmImage
 
     ''' <summary>Polls the controller's state and shows an alarm on the unlock button.</summary>
     Private Sub tmrLocked_Tick(sender As Object, e As EventArgs) Handles tmrLocked.Tick
-        If Not Grbl.Connected OrElse Streaming Then Exit Sub
+        If Not Grbl.Connected OrElse Streaming OrElse Not SerPort.IsOpen() Then Exit Sub
         Dim State As String = Grbl.State()
         tsbUnLock.BackColor = If(State = "Alarm", Color.Red, SystemColors.Control)
         If State = "Alarm" Then F_Main.Info("Alarm: unlock to go on")
