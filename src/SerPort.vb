@@ -64,7 +64,9 @@ Public Module SerPort
         Return Link IsNot Nothing
     End Function
 
+    ''' <summary>Closes the link; the controller is no longer connected.</summary>
     Public Sub Close()
+        Grbl.Connected = False
         Dim S As IO.Stream = Link, R As IO.Stream = Incoming
         Link = Nothing
         Incoming = Nothing
