@@ -112,16 +112,7 @@ Partial Public Class frmOptions
         ' Dynamic power can be changed only while laser mode is checked.
         chkDynamicPower.Enabled = chkLaserMode.Checked
 
-        For I = 0 To CurrParam.Length - 1
-            ' Parameters with a negative P have no "$" number and are left out of the grid.
-            If CurrParam(I).P >= 0 Then
-                dgvParam.Rows.Add(CurrParam(I).Name, _
-                                  CurrParam(I).Um, _
-                                  CurrParam(I).def.ToString.Replace(",", "."), _
-                                  "$" & CurrParam(I).P.ToString, _
-                                  "")
-            End If
-        Next
+        FillParams()
         Dim app As String
         Dim prf() As String
         txtHeader.Text = ""
@@ -206,6 +197,21 @@ Partial Public Class frmOptions
         ' Assigning DialogResult on a modal form closes it. Setting it to None here leaves the
         ' dialog open.
         DialogResult = DialogResult.None
+    End Sub
+
+    ''' <summary>The controller's settings, CurrParam, into the grid.</summary>
+    Private Sub FillParams()
+        Dim I As Integer
+        For I = 0 To CurrParam.Length - 1
+            ' Parameters with a negative P have no "$" number and are left out of the grid.
+            If CurrParam(I).P >= 0 Then
+                dgvParam.Rows.Add(CurrParam(I).Name, _
+                                  CurrParam(I).Um, _
+                                  CurrParam(I).def.ToString.Replace(",", "."), _
+                                  "$" & CurrParam(I).P.ToString, _
+                                  "")
+            End If
+        Next
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -165,9 +165,7 @@ Partial Public Class frmOptions
     Private Sub btnLoadParam_Click(sender As Object, e As EventArgs) Handles btnLoadParam.Click
         Grbl.ReadParams()
         dgvParam.Rows.Clear()
-        For Each P As Grbl.ParamType In CurrParam
-            dgvParam.Rows.Add(P.Name, P.Um, P.def.ToString.Replace(",", "."), "$" & P.P.ToString, "")
-        Next
+        FillParams()
     End Sub
 
     ''' <summary>Sends each value that differs from the controller's, and shows its answer.</summary>
