@@ -108,8 +108,12 @@ Public Module ApplConst
     End Function
 
     Private Function GetL(Key As String, ParamArray Def() As String) As List(Of String)
-        If Cfg.ContainsKey(Key) Then Return Cfg(Key).FindAll(Function(Item) Item <> "")
-        Return New List(Of String)(Def)
+        If Not Cfg.ContainsKey(Key) Then Return New List(Of String)(Def)
+        Dim L As New List(Of String)
+        For Each Item As String In Cfg(Key)
+            If Item <> "" Then L.Add(Item)
+        Next
+        Return L
     End Function
 
     Private Function GetN(Key As String, Def As Double) As Double
@@ -157,7 +161,8 @@ Public Module ApplConst
         Footer = GetL("Footer", "M5", "G0 X0 Y0")
         Profiles = GetL("Profiles", "Wood : 800 : 1000 : 1 : 0 : 0 : 0", "Cardboard : 400 : 2500 : 1 : 0 : 0 : 0")
         Curves = GetL("Curves")
-        FirmwareGRBL = GetB("FirmwareGRBL", True)
+        ' Marlin is for a registered licence only: without it the program stays on GRBL.
+        FirmwareGRBL = GetB("FirmwareGRBL", True) OrElse (AppDesc.Functionality And AppDesc.FunctionalityType.Option1) = 0
         Arduino = GetN("Arduino", 3)
         Firmware = GetS("Firmware", "")
         FirmwareID = GetS("FirmwareID", "")
@@ -192,56 +197,65 @@ Public Module ApplConst
     ''' <summary>Writes the configuration back to its file.</summary>
     Public Sub UpdateCfg()
         Dim Out As New List(Of String)
-        Dim Put = Sub(Key As String, Value As Object) Out.Add(Key & "=" & Convert.ToString(Value, Globalization.CultureInfo.InvariantCulture))
-        Put("Culture", Culture)
-        Put("GreyMode", CInt(GreyMode))
-        Put("ImgWidth", ImgWidth)
-        Put("ImgHeight", ImgHeight)
-        Put("Resolution", Resolution)
-        Put("OriginX", OriginX)
-        Put("OriginY", OriginY)
-        Put("OriginBase", OriginBase)
-        Put("TraceMode", CInt(TraceMode))
-        Put("PatternMode", CInt(PatternMode))
-        Put("DotMode", DotMode)
-        Put("WhiteBorder", WhiteBorder)
-        Put("CMap", String.Join(";", CMap))
-        Put("MaxSpeed", MaxSpeed)
-        ' A list is written one line an item; an empty list as one empty line, so that it stays empty.
-        For Each L In {Header, Footer, Profiles, Curves}
-            Dim Key As String = If(L Is Header, "Header", If(L Is Footer, "Footer", If(L Is Profiles, "Profiles", "Curves")))
-            If L.Count = 0 Then Put(Key, "")
-            For Each Item As String In L : Put(Key, Item.Trim) : Next
-        Next
-        Put("FirmwareGRBL", FirmwareGRBL)
-        Put("Arduino", Arduino)
-        Put("Firmware", Firmware)
-        Put("FirmwareID", FirmwareID)
-        Put("FirmwareVersion", FirmwareVersion)
-        Put("OptimizedBorder", OptimizedBorder)
-        Put("LookupTable", String.Join(";", LookupTable))
-        Put("ColorMap", ColorMap)
-        Put("OrtoScan", OrtoScan)
-        Put("VectResol", VectResol)
-        Put("VectSorted", CInt(VectSorted))
-        Put("FullResG", FullResG)
-        Put("FullResPix", FullResPix)
-        Put("ContourOnly", ContourOnly)
-        Put("VectThreshold", VectThreshold)
-        Put("Histeresis", Histeresis)
-        Put("ArcResol", ArcResol)
-        Put("ArcApprox", ArcApprox)
-        Put("FlashProgrammer", FlashProgrammer)
-        Put("GrblDynamicPower", Grbl.GrblDynamicPower)
-        Put("LaserMode", Source.Marlin.LaserMode)
-        Put("M106Std", Source.Marlin.M106Std)
-        Put("Z0", Source.Marlin.Z0)
-        Put("Z255", Source.Marlin.Z255)
-        Put("ZFocus", Source.Marlin.ZFocus)
-        Put("SerialPortCfg", SerPort.SerialPortCfg)
-        Put("SerTimeOut", SerPort.SerTimeOut)
+        Put(Out, "Culture", Culture)
+        Put(Out, "GreyMode", CInt(GreyMode))
+        Put(Out, "ImgWidth", ImgWidth)
+        Put(Out, "ImgHeight", ImgHeight)
+        Put(Out, "Resolution", Resolution)
+        Put(Out, "OriginX", OriginX)
+        Put(Out, "OriginY", OriginY)
+        Put(Out, "OriginBase", OriginBase)
+        Put(Out, "TraceMode", CInt(TraceMode))
+        Put(Out, "PatternMode", CInt(PatternMode))
+        Put(Out, "DotMode", DotMode)
+        Put(Out, "WhiteBorder", WhiteBorder)
+        Put(Out, "CMap", String.Join(";", CMap))
+        Put(Out, "MaxSpeed", MaxSpeed)
+        PutList(Out, "Header", Header)
+        PutList(Out, "Footer", Footer)
+        PutList(Out, "Profiles", Profiles)
+        PutList(Out, "Curves", Curves)
+        Put(Out, "FirmwareGRBL", FirmwareGRBL)
+        Put(Out, "Arduino", Arduino)
+        Put(Out, "Firmware", Firmware)
+        Put(Out, "FirmwareID", FirmwareID)
+        Put(Out, "FirmwareVersion", FirmwareVersion)
+        Put(Out, "OptimizedBorder", OptimizedBorder)
+        Put(Out, "LookupTable", String.Join(";", LookupTable))
+        Put(Out, "ColorMap", ColorMap)
+        Put(Out, "OrtoScan", OrtoScan)
+        Put(Out, "VectResol", VectResol)
+        Put(Out, "VectSorted", CInt(VectSorted))
+        Put(Out, "FullResG", FullResG)
+        Put(Out, "FullResPix", FullResPix)
+        Put(Out, "ContourOnly", ContourOnly)
+        Put(Out, "VectThreshold", VectThreshold)
+        Put(Out, "Histeresis", Histeresis)
+        Put(Out, "ArcResol", ArcResol)
+        Put(Out, "ArcApprox", ArcApprox)
+        Put(Out, "FlashProgrammer", FlashProgrammer)
+        Put(Out, "GrblDynamicPower", Grbl.GrblDynamicPower)
+        Put(Out, "LaserMode", Source.Marlin.LaserMode)
+        Put(Out, "M106Std", Source.Marlin.M106Std)
+        Put(Out, "Z0", Source.Marlin.Z0)
+        Put(Out, "Z255", Source.Marlin.Z255)
+        Put(Out, "ZFocus", Source.Marlin.ZFocus)
+        Put(Out, "SerialPortCfg", SerPort.SerialPortCfg)
+        Put(Out, "SerTimeOut", SerPort.SerTimeOut)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.GetFullPath(CfgFile())))
         IO.File.WriteAllLines(CfgFile(), Out)
+    End Sub
+
+    Private Sub Put(Out As List(Of String), Key As String, Value As Object)
+        Out.Add(Key & "=" & Convert.ToString(Value, Globalization.CultureInfo.InvariantCulture))
+    End Sub
+
+    ''' <summary>A list is written one line an item; an empty list as one empty line, so that it stays empty.</summary>
+    Private Sub PutList(Out As List(Of String), Key As String, L As List(Of String))
+        If L.Count = 0 Then Put(Out, Key, "")
+        For Each Item As String In L
+            Put(Out, Key, Item.Trim)
+        Next
     End Sub
 
     ''' <summary>Creates each folder level of Path, whose levels are split by Separator.</summary>

@@ -55,9 +55,17 @@ Public Module Appl_Sub
                 If M.Success Then X = Val(M.Groups(1).Value)
                 M = Regex.Match(L, "Y(-?[\d.]+)")
                 If M.Success Then Y = Val(M.Groups(1).Value)
-                If First Then MinX = X : MaxX = X : MinY = Y : MaxY = Y : First = False
-                MinX = Math.Min(MinX, X) : MaxX = Math.Max(MaxX, X)
-                MinY = Math.Min(MinY, Y) : MaxY = Math.Max(MaxY, Y)
+                If First Then
+                    MinX = X
+                    MaxX = X
+                    MinY = Y
+                    MaxY = Y
+                    First = False
+                End If
+                MinX = Math.Min(MinX, X)
+                MaxX = Math.Max(MaxX, X)
+                MinY = Math.Min(MinY, Y)
+                MaxY = Math.Max(MaxY, Y)
             End If
         Next
         If Ret.Power(0) = Integer.MaxValue Then Ret.Power(0) = 0

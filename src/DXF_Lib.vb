@@ -79,7 +79,7 @@ Public Module DXF_Lib
 
     Public MinX, MaxX, MinY, MaxY As Long
     Public Scaling As Single = 1
-    ''' <summary>Drawing units per mm of output.</summary>
+    ''' <summary>Drawing mm per mm of output.</summary>
     Public DXF_Scale As Double = 1
     Public ArrTot_Arcs, ArrTot_Ellipses, ArrTot_Circles, ArrTot_Lines, ArrTot_Points As Long
     Public ArrTot_Vertexes, ArrTot_Polylines, ArrTot_Texts, ArrTot_Layers As Long
@@ -121,7 +121,9 @@ Public Module DXF_Lib
         Dim S As Double = Math.Atan2(y1 - Yc, x1 - Xc)
         Dim E As Double = Math.Atan2(y2 - Yc, x2 - Xc)
         If B < 0 Then
-            Dim T As Double = S : S = E : E = T
+            Dim T As Double = S
+            S = E
+            E = T
         End If
         If S < 0 Then S += 2 * Math.PI
         If E < 0 Then E += 2 * Math.PI
@@ -131,11 +133,16 @@ Public Module DXF_Lib
 
     Private Sub Extent(x As Double, y As Double)
         If FirstCoordinate Then
-            MinX = x : MaxX = x : MinY = y : MaxY = y
+            MinX = x
+            MaxX = x
+            MinY = y
+            MaxY = y
             FirstCoordinate = False
         End If
-        MinX = Math.Min(MinX, CLng(x)) : MaxX = Math.Max(MaxX, CLng(x))
-        MinY = Math.Min(MinY, CLng(y)) : MaxY = Math.Max(MaxY, CLng(y))
+        MinX = Math.Min(MinX, CLng(x))
+        MaxX = Math.Max(MaxX, CLng(x))
+        MinY = Math.Min(MinY, CLng(y))
+        MaxY = Math.Max(MaxY, CLng(y))
     End Sub
 
     Private Function LayerIndex(Name As String) As Integer
@@ -175,7 +182,10 @@ Public Module DXF_Lib
         Dim InPolyline As Boolean = False
         Dim P As Integer = 0
         Do While P < Codes.Count
-            If Codes(P) <> 0 Then P += 1 : Continue Do
+            If Codes(P) <> 0 Then
+                P += 1
+                Continue Do
+            End If
             Dim Kind As String = Values(P).ToUpper
             ' The group pairs of this entity run up to the next code 0.
             Dim Q As Integer = P + 1
@@ -198,6 +208,12 @@ Public Module DXF_Lib
         Return Val(Values(I))
     End Function
 
+    ''' <summary>The value of a group code, 0 where the entity has none.</summary>
+    Private Function Value(G As Dictionary(Of Integer, Double), Code As Integer) As Double
+        If G.ContainsKey(Code) Then Return G(Code)
+        Return 0
+    End Function
+
     Private Sub ReadEntity(Kind As String, Codes As List(Of Integer), Values As List(Of String), First As Integer, Last As Integer, ByRef InPolyline As Boolean)
         Dim G As New Dictionary(Of Integer, Double)
         Dim Layer As Integer = 0
@@ -209,36 +225,32 @@ Public Module DXF_Lib
                 G(Codes(I)) = Num(Values, I)
             End If
         Next
-        Dim V = Function(Code As Integer) As Double
-                    If G.ContainsKey(Code) Then Return G(Code)
-                    Return 0
-                End Function
         If Kind <> "SEQEND" Then Layer = LayerIndex(LayerName)
         Select Case Kind
             Case "POINT"
                 Grow(PointArray, ArrTot_Points)
-                PointArray(ArrTot_Points).x = CLng(V(10) * Units)
-                PointArray(ArrTot_Points).y = CLng(V(20) * Units)
+                PointArray(ArrTot_Points).x = CLng(Value(G, 10) * Units)
+                PointArray(ArrTot_Points).y = CLng(Value(G, 20) * Units)
                 PointArray(ArrTot_Points).Layer = Layer
-                Extent(V(10) * Units, V(20) * Units)
+                Extent(Value(G, 10) * Units, Value(G, 20) * Units)
                 ArrTot_Points += 1
             Case "LINE"
                 Grow(LineArray, ArrTot_Lines)
-                LineArray(ArrTot_Lines).X0 = CLng(V(10) * Units)
-                LineArray(ArrTot_Lines).Y0 = CLng(V(20) * Units)
-                LineArray(ArrTot_Lines).X1 = CLng(V(11) * Units)
-                LineArray(ArrTot_Lines).Y1 = CLng(V(21) * Units)
+                LineArray(ArrTot_Lines).X0 = CLng(Value(G, 10) * Units)
+                LineArray(ArrTot_Lines).Y0 = CLng(Value(G, 20) * Units)
+                LineArray(ArrTot_Lines).X1 = CLng(Value(G, 11) * Units)
+                LineArray(ArrTot_Lines).Y1 = CLng(Value(G, 21) * Units)
                 LineArray(ArrTot_Lines).Layer = Layer
-                Extent(V(10) * Units, V(20) * Units)
-                Extent(V(11) * Units, V(21) * Units)
+                Extent(Value(G, 10) * Units, Value(G, 20) * Units)
+                Extent(Value(G, 11) * Units, Value(G, 21) * Units)
                 ArrTot_Lines += 1
             Case "CIRCLE", "ARC"
                 Dim A As DXFArc
-                A.x = CLng(V(10) * Units)
-                A.y = CLng(V(20) * Units)
-                A.R = CLng(V(40) * Units)
-                A.A1 = Deg2Rad(V(50))
-                A.A2 = Deg2Rad(If(Kind = "ARC", V(51), 360))
+                A.x = CLng(Value(G, 10) * Units)
+                A.y = CLng(Value(G, 20) * Units)
+                A.R = CLng(Value(G, 40) * Units)
+                A.A1 = Deg2Rad(Value(G, 50))
+                A.A2 = Deg2Rad(If(Kind = "ARC", Value(G, 51), 360))
                 A.Layer = Layer
                 Extent(A.x - A.R, A.y - A.R)
                 Extent(A.x + A.R, A.y + A.R)
@@ -254,37 +266,41 @@ Public Module DXF_Lib
             Case "ELLIPSE"
                 Grow(EllipseArray, ArrTot_Ellipses)
                 Dim E As DXFEllipse
-                E.xC = CLng(V(10) * Units)
-                E.yC = CLng(V(20) * Units)
-                E.xM = CLng(V(11) * Units)
-                E.yM = CLng(V(21) * Units)
-                E.R = V(40)
-                E.A1 = V(41)
-                E.A2 = If(G.ContainsKey(42), V(42), 2 * Math.PI)
+                E.xC = CLng(Value(G, 10) * Units)
+                E.yC = CLng(Value(G, 20) * Units)
+                E.xM = CLng(Value(G, 11) * Units)
+                E.yM = CLng(Value(G, 21) * Units)
+                E.R = Value(G, 40)
+                E.A1 = Value(G, 41)
+                E.A2 = If(G.ContainsKey(42), Value(G, 42), 2 * Math.PI)
                 E.Layer = Layer
-                Dim Major As Double = Distance(0, 0, E.xM, E.yM)
-                Extent(E.xC - Major, E.yC - Major)
-                Extent(E.xC + Major, E.yC + Major)
+                ' The whole ellipse's own extent: x = xM cos t - R yM sin t reaches Sqrt(xM^2 + (R yM)^2).
+                Dim HalfX As Double = Math.Sqrt(CDbl(E.xM) ^ 2 + (E.R * E.yM) ^ 2), HalfY As Double = Math.Sqrt(CDbl(E.yM) ^ 2 + (E.R * E.xM) ^ 2)
+                Extent(E.xC - HalfX, E.yC - HalfY)
+                Extent(E.xC + HalfX, E.yC + HalfY)
                 EllipseArray(ArrTot_Ellipses) = E
                 ArrTot_Ellipses += 1
             Case "LWPOLYLINE"
-                StartPolyline(Layer, (CInt(V(70)) And 1) <> 0)
+                StartPolyline(Layer, (CInt(Value(G, 70)) And 1) <> 0)
                 For I As Integer = First To Last - 1
                     Select Case Codes(I)
-                        Case 10 : AddVertex(Num(Values, I), 0, 0, Layer)
-                        Case 20 : VertexArray(ArrTot_Vertexes - 1).y = CLng(Num(Values, I) * Units)
+                        Case 10
+                            AddVertex(Num(Values, I), 0, 0, Layer)
+                        Case 20
+                            VertexArray(ArrTot_Vertexes - 1).y = CLng(Num(Values, I) * Units)
                             Extent(VertexArray(ArrTot_Vertexes - 1).x, VertexArray(ArrTot_Vertexes - 1).y)
-                        Case 42 : VertexArray(ArrTot_Vertexes - 1).B = Num(Values, I)
+                        Case 42
+                            VertexArray(ArrTot_Vertexes - 1).B = Num(Values, I)
                     End Select
                 Next
                 PolylineArray(ArrTot_Polylines - 1).Vertex2 = ArrTot_Vertexes - 1
             Case "POLYLINE"
-                StartPolyline(Layer, (CInt(V(70)) And 1) <> 0)
+                StartPolyline(Layer, (CInt(Value(G, 70)) And 1) <> 0)
                 InPolyline = True
             Case "VERTEX"
                 If InPolyline Then
-                    AddVertex(V(10), V(20), V(42), Layer)
-                    Extent(V(10) * Units, V(20) * Units)
+                    AddVertex(Value(G, 10), Value(G, 20), Value(G, 42), Layer)
+                    Extent(Value(G, 10) * Units, Value(G, 20) * Units)
                     PolylineArray(ArrTot_Polylines - 1).Vertex2 = ArrTot_Vertexes - 1
                 End If
             Case "SEQEND"

@@ -23,7 +23,10 @@ Public Class FloydSteinbergDither
                 Dim BestD As Single = Single.MaxValue
                 For Each P As Color In Palette
                     Dim D As Single = (Err(I) - P.R) ^ 2 + (Err(I + 1) - P.G) ^ 2 + (Err(I + 2) - P.B) ^ 2
-                    If D < BestD Then BestD = D : Best = P
+                    If D < BestD Then
+                        BestD = D
+                        Best = P
+                    End If
                 Next
                 Out.SetPixel(X, Y, Best)
                 Dim E() As Single = {Err(I) - Best.R, Err(I + 1) - Best.G, Err(I + 2) - Best.B}

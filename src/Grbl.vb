@@ -18,7 +18,7 @@ Public Module Grbl
     ''' <summary>The controller's highest S ($30).</summary>
     Public MaxPower As Integer = 1000
     Public CurrParam() As ParamType = {}
-    ''' <summary>Why the last Connect failed.</summary>
+    ''' <summary>Why the last Connect failed: the port's error, or "no answer".</summary>
     Public LastError As String = ""
 
     ''' <summary>Names and units of GRBL's settings, "number|name|unit".</summary>
@@ -42,14 +42,19 @@ Public Module Grbl
     Public Function Connect() As String
         Dim Welcome As String = ""
         Connected = False
+        LastError = ""
         Try
             SerPort.Open()
             SerPort.Write(Chr(24))
             Do
                 Dim Line As String = SerPort.ReadLine()
-                If Line = "" OrElse Line.StartsWith("Grbl") OrElse Line.Contains("Marlin") Then Welcome = Line : Exit Do
+                If Line = "" OrElse Line.StartsWith("Grbl") OrElse Line.Contains("Marlin") Then
+                    Welcome = Line
+                    Exit Do
+                End If
             Loop
-            If Welcome <> "" Then FirmwareGRBL = Welcome.StartsWith("Grbl")
+            ' Marlin is for a registered licence only: without it the program stays on GRBL.
+            If Welcome <> "" Then FirmwareGRBL = Welcome.StartsWith("Grbl") OrElse (AppDesc.Functionality And AppDesc.FunctionalityType.Option1) = 0
             If Welcome.StartsWith("Grbl") Then
                 FirmwareVersion = Welcome.Split(" "c)(1)
                 Grbl_1x = FirmwareVersion.StartsWith("1.")
@@ -59,13 +64,14 @@ Public Module Grbl
                 FirmwareVersion = Welcome
                 Connected = True
             Else
+                LastError = "no answer"
                 SerPort.Close()
             End If
         Catch ex As Exception
             Welcome = ""
             LastError = ex.Message
         End Try
-        ApplConst.F_Main?.Conn(Connected)
+        If ApplConst.F_Main IsNot Nothing Then ApplConst.F_Main.Conn(Connected)
         Return Welcome
     End Function
 
@@ -78,7 +84,7 @@ Public Module Grbl
         Do
             Dim Answer As String = SerPort.ReadLine()
             If Answer = "" OrElse Answer = "ok" OrElse Answer.StartsWith("error") OrElse Answer.StartsWith("ALARM") Then Return Answer
-            Lines?.Add(Answer)
+            If Lines IsNot Nothing Then Lines.Add(Answer)
         Loop
     End Function
 
@@ -93,9 +99,14 @@ Public Module Grbl
             Dim P As ParamType
             P.P = CInt(M.Groups(1).Value)
             P.def = CSng(Val(M.Groups(2).Value))
-            Dim Known As String = ParamNames.FirstOrDefault(Function(N) N.StartsWith(P.P & "|"))
-            P.Name = If(Known Is Nothing, "$" & P.P, Known.Split("|"c)(1))
-            P.Um = If(Known Is Nothing, "", Known.Split("|"c)(2))
+            P.Name = "$" & P.P
+            P.Um = ""
+            For Each Known As String In ParamNames
+                If Known.StartsWith(P.P & "|") Then
+                    P.Name = Known.Split("|"c)(1)
+                    P.Um = Known.Split("|"c)(2)
+                End If
+            Next
             Params.Add(P)
             If P.P = 30 Then MaxPower = CInt(P.def)
             If P.P = 32 Then GrblLaserMode = P.def <> 0

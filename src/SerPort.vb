@@ -32,14 +32,16 @@ Public Module SerPort
             Link = New IO.FileStream(A(0).Trim, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
             Incoming = New IO.FileStream(A(0).Trim, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         End Try
-        Dim Into As New Concurrent.BlockingCollection(Of String)
-        Lines = Into
-        Dim S As IO.Stream = Incoming
-        Reader = New Threading.Thread(Sub() Read(S, Into)) With {.IsBackground = True}
-        Reader.Start()
+        Lines = New Concurrent.BlockingCollection(Of String)
+        Reader = New Threading.Thread(AddressOf Read)
+        Reader.IsBackground = True
+        Reader.Start(New Object() {Incoming, Lines})
     End Sub
 
-    Private Sub Read(S As IO.Stream, Into As Concurrent.BlockingCollection(Of String))
+    ''' <summary>Reads the stream State(0) into lines for the collection State(1), until the link is replaced or closed.</summary>
+    Private Sub Read(State As Object)
+        Dim S As IO.Stream = CType(State, Object())(0)
+        Dim Into As Concurrent.BlockingCollection(Of String) = CType(State, Object())(1)
         Dim Line As New Text.StringBuilder
         Do While Incoming Is S
             Dim B As Integer
@@ -80,7 +82,10 @@ Public Module SerPort
     ''' <summary>Writes the text as it is; a closed port throws InvalidOperationException.</summary>
     Public Sub Write(Text As String)
         If Link Is Nothing Then Throw New InvalidOperationException("The port is closed.")
-        Dim B() As Byte = Text.Select(Function(C) CByte(AscW(C) And 255)).ToArray
+        Dim B(Text.Length - 1) As Byte
+        For I As Integer = 0 To Text.Length - 1
+            B(I) = CByte(AscW(Text(I)) And 255)
+        Next
         Link.Write(B, 0, B.Length)
         Link.Flush()
     End Sub

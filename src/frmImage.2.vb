@@ -391,12 +391,12 @@ Partial Public Class frmImage
 
             ' Drawing coordinates are shifted by the minimum, scaled and offset. Y is inverted
             ' because bitmap rows grow downward: with Scaling 2, MinY 0 and height 500, Y 100 maps
-            ' to 300 + dxfOffset.
+            ' to 299 + dxfOffset, and MinY to the bottom row.
             g.DrawLine(P,
             dxfOffset + (X0 - DXF_Lib.MinX) * DXF_Lib.Scaling,
-            dxfOffset + CInt((bmp.Height - (Y0 - DXF_Lib.MinY) * DXF_Lib.Scaling) / 1),
+            dxfOffset + CInt((bmp.Height - 1 - (Y0 - DXF_Lib.MinY) * DXF_Lib.Scaling) / 1),
             dxfOffset + (X1 - DXF_Lib.MinX) * DXF_Lib.Scaling,
-            dxfOffset + CInt((bmp.Height - (Y1 - DXF_Lib.MinY) * DXF_Lib.Scaling) / 1))
+            dxfOffset + CInt((bmp.Height - 1 - (Y1 - DXF_Lib.MinY) * DXF_Lib.Scaling) / 1))
 
         End Using
 
@@ -443,7 +443,7 @@ Partial Public Class frmImage
             ' scaling.
             My = Mx * R
 
-            g.TranslateTransform(dxfOffset + CInt((xC - DXF_Lib.MinX) * DXF_Lib.Scaling), dxfOffset + CInt(bmp.Height - (yC - DXF_Lib.MinY) * DXF_Lib.Scaling))
+            g.TranslateTransform(dxfOffset + CInt((xC - DXF_Lib.MinX) * DXF_Lib.Scaling), dxfOffset + CInt(bmp.Height - 1 - (yC - DXF_Lib.MinY) * DXF_Lib.Scaling))
             g.RotateTransform(-AngOffset)
             g.DrawArc(P, (-Mx) * DXF_Lib.Scaling, (-My) * DXF_Lib.Scaling, Mx * 2 * DXF_Lib.Scaling, My * 2 * DXF_Lib.Scaling, Start, Skip)
             ' The transform must be undone before g is reused.
@@ -466,7 +466,7 @@ Partial Public Class frmImage
             Skip = -Math.Abs(A2 - A1)
             Bounds.X = dxfOffset + CInt((x - DXF_Lib.MinX - R) * DXF_Lib.Scaling)
             ' The box's top edge comes from y + R, because y is inverted.
-            Bounds.Y = dxfOffset + CInt((bmp.Height - (y - DXF_Lib.MinY + R) * DXF_Lib.Scaling) / 1)
+            Bounds.Y = dxfOffset + CInt((bmp.Height - 1 - (y - DXF_Lib.MinY + R) * DXF_Lib.Scaling) / 1)
             Bounds.Height = R * 2 * DXF_Lib.Scaling
             Bounds.Width = R * 2 * DXF_Lib.Scaling
             ' A box with zero width or height is not passed to DrawArc; this includes a radius

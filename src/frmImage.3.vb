@@ -225,9 +225,9 @@ Partial Public Class frmImage
         Call SetOrigin(-1)
 
         ' The bitmap is the toolpath area divided by Resolution. For example, a width of 100 with
-        ' Resolution 0.1 gives 1000 pixels. A size that rounds to 0 makes the Bitmap constructor
-        ' throw ArgumentException.
-        Dim bmp As Bitmap = New Bitmap(CInt(CSng(ImgWidth) / Resolution), CInt(CSng(ImgHeight) / Resolution))
+        ' Resolution 0.1 gives 1001 pixels: one more, so that both edges of the area are drawn, and a
+        ' drawing with nothing in it still has a picture.
+        Dim bmp As Bitmap = New Bitmap(CInt(CSng(ImgWidth) / Resolution) + 1, CInt(CSng(ImgHeight) / Resolution) + 1)
 
 
         picImage.Image = bmp
@@ -322,10 +322,10 @@ Partial Public Class frmImage
                 If (NewX <> OldX) OrElse (NewY <> OldY) OrElse (NewS <> OldS) Then
 
                     MyGraph.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-                    ' Bitmap rows grow downward, so Y is flipped and Y 0 lands on the bottom edge.
+                    ' Bitmap rows grow downward, so Y is flipped and Y 0 lands on the bottom row.
                     ' Coordinates are divided by Resolution, the same factor used for the bitmap
                     ' size.
-                    MyGraph.DrawLine(Pen, OldX / Resolution, bmp.Height - (OldY / Resolution), NewX / Resolution, bmp.Height - (NewY / Resolution))
+                    MyGraph.DrawLine(Pen, OldX / Resolution, bmp.Height - 1 - (OldY / Resolution), NewX / Resolution, bmp.Height - 1 - (NewY / Resolution))
 
                     OldX = NewX
                     OldY = NewY
@@ -434,8 +434,9 @@ Partial Public Class frmImage
         Dim CurrentX As Single = 0
         Dim CurrentY As Single = 0
         Dim LastS As Integer = 0
-        Dim LastX As Single
-        Dim LastY As Single
+        ' The head's place is not known before the first point, so that its move is kept.
+        Dim LastX As Single = -1
+        Dim LastY As Single = -1
         Dim LastS_str As String = ""
 
         Dim HBuffering As Boolean = False
@@ -475,6 +476,12 @@ Partial Public Class frmImage
             If Item.ToLower.Contains("end v") Then
                 VBuffering = False
                 Item += Chr(13)
+            End If
+
+            ' A section's end writes the end of the run it holds.
+            If Not (HBuffering OrElse VBuffering) AndAlso LastS_str <> "" Then
+                Out.Add(LastS_str)
+                LastS_str = ""
             End If
 
             If HBuffering OrElse VBuffering Then
@@ -571,6 +578,9 @@ Partial Public Class frmImage
                 HBuffering = False
                 Item += Chr(13)
             End If
+
+            ' The last point of a section stays, whatever its S.
+            If Item.ToLower.Contains("end h") Or Item.ToLower.Contains("end v") Then Buffer.Add(LastS_str)
 
 
             If (HBuffering) Then

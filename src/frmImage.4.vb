@@ -20,6 +20,7 @@ Partial Public Class frmImage
                 tsbBiDir.Enabled = True
                 tsbMonoDir.Enabled = True
                 tsbSilhouette.Enabled = True
+                tsbEdge.Enabled = True
                 tsbScanHor.Enabled = True
                 ' Diagonal scanning is offered only together with dot mode.
                 tsbScanDiag.Enabled = ApplConst.DotMode
@@ -34,6 +35,7 @@ Partial Public Class frmImage
                 tsbBiDir.Enabled = True
                 tsbMonoDir.Enabled = True
                 tsbSilhouette.Enabled = True
+                tsbEdge.Enabled = True
                 tsbScanHor.Enabled = True
                 tsbScanDiag.Enabled = ApplConst.DotMode
                 tsbScanVert.Enabled = True
@@ -46,6 +48,7 @@ Partial Public Class frmImage
                 tsbBiDir.Enabled = True
                 tsbMonoDir.Enabled = True
                 tsbSilhouette.Enabled = True
+                tsbEdge.Enabled = True
                 tsbScanHor.Enabled = False
                 tsbScanDiag.Enabled = False
                 tsbScanVert.Enabled = False
@@ -60,6 +63,7 @@ Partial Public Class frmImage
                 tsbBiDir.Enabled = False
                 tsbMonoDir.Enabled = False
                 tsbSilhouette.Enabled = False
+                tsbEdge.Enabled = False
                 tsbScanHor.Enabled = False
                 tsbScanDiag.Enabled = False
                 tsbScanVert.Enabled = False
@@ -88,6 +92,7 @@ Partial Public Class frmImage
         tsbSetup_EnabledChanged(tsbBiDir, System.EventArgs.Empty)
         tsbSetup_EnabledChanged(tsbMonoDir, System.EventArgs.Empty)
         tsbSetup_EnabledChanged(tsbSilhouette, System.EventArgs.Empty)
+        tsbSetup_EnabledChanged(tsbEdge, System.EventArgs.Empty)
         tsbSetup_EnabledChanged(tsbScanHor, System.EventArgs.Empty)
         tsbSetup_EnabledChanged(tsbScanDiag, System.EventArgs.Empty)
         tsbSetup_EnabledChanged(tsbScanVert, System.EventArgs.Empty)
@@ -574,6 +579,28 @@ Partial Public Class frmImage
         g.Dispose()
         ApplConst.F_Main.Info("Done")
         Return newBitmap
+    End Function
+
+    ''' <summary>
+    ''' Contrast (-127..127) stretches each channel about the middle grey and brightness (-127..127)
+    ''' is added to it; then the gamma brightens (above 1) or darkens (below 1).
+    ''' </summary>
+    Private Function imgAdjust(original As Bitmap, Gamma As Single, Brightness As Integer, Contrast As Integer) As Bitmap
+        Dim F As Double = 259 * (Contrast + 255) / (255 * (259 - Contrast))
+        Dim Map(255) As Byte
+        For V As Integer = 0 To 255
+            Map(V) = CByte(255 * (Math.Max(0, Math.Min(255, F * (V - 128) + 128 + Brightness)) / 255) ^ (1 / Gamma))
+        Next
+        imgAdjust = New Bitmap(original)
+        Dim Data As BitmapData = imgAdjust.LockBits(New Rectangle(0, 0, original.Width, original.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
+        Dim Bytes(Math.Abs(Data.Stride) * original.Height - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(Data.Scan0, Bytes, 0, Bytes.Length)
+        ' Blue, green and red take the map; alpha stays.
+        For I As Integer = 0 To Bytes.Length - 1
+            If I Mod 4 <> 3 Then Bytes(I) = Map(Bytes(I))
+        Next
+        Runtime.InteropServices.Marshal.Copy(Bytes, 0, Data.Scan0, Bytes.Length)
+        imgAdjust.UnlockBits(Data)
     End Function
 
     Public Sub userAdjust()

@@ -29,13 +29,28 @@ Partial Public Class frmImage
 
 #Region "Load and show"
     Private Sub tsbLoad_Click(sender As Object, e As EventArgs) Handles tsbLoad.Click
-        Using Dlg As New OpenFileDialog With {.Filter = "Images and drawings|*.bmp;*.jpg;*.jpeg;*.png;*.gif;*.dxf|DXF|*.dxf|All|*.*"}
+        Using Dlg As New OpenFileDialog
+            Dlg.Filter = "Images and drawings|*.bmp;*.jpg;*.jpeg;*.png;*.gif;*.dxf|DXF|*.dxf|All|*.*"
             If Dlg.ShowDialog() = DialogResult.OK Then LoadFile(Dlg.FileName)
         End Using
     End Sub
 
-    ''' <summary>Opens a picture into ApplConst.LoadedImage, or a .dxf drawing through ReadDXFFile.</summary>
+    ''' <summary>
+    ''' Opens a picture into ApplConst.LoadedImage, or a .dxf drawing through ReadDXFFile. A file that
+    ''' is no picture is reported, and the program goes on with what it had.
+    ''' </summary>
     Friend Sub LoadFile(FileName As String)
+        Dim Picture As Bitmap = Nothing
+        If IO.Path.GetExtension(FileName).ToUpper <> ".DXF" Then
+            Try
+                Using Img As Image = Image.FromFile(FileName)
+                    Picture = New Bitmap(Img)
+                End Using
+            Catch ex As Exception
+                MessageBox.Show("Error loading image: " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
+        End If
         ImgFileName = FileName
         lblFileType.Text = IO.Path.GetExtension(FileName).TrimStart("."c).ToUpper
         DXFMode = lblFileType.Text = "DXF"
@@ -52,17 +67,19 @@ Partial Public Class frmImage
             ReadDXFFile(FileName)
             ShowDXFSize()
         Else
-            Using Img As Image = Image.FromFile(FileName)
-                ApplConst.LoadedImage = New Bitmap(Img)
-            End Using
+            ApplConst.LoadedImage = Picture
             Ratio = ApplConst.LoadedImage.Width / ApplConst.LoadedImage.Height
             txtWidth.Text = Normalize(Math.Round(ApplConst.LoadedImage.Width * Resolution, 2).ToString)
             txtHeight.Text = Normalize(Math.Round(ApplConst.LoadedImage.Height * Resolution, 2).ToString)
             ResetImage()
             tsbGenerate.Enabled = True
         End If
+        ' A new file starts unturned and unflipped.
         LastRot = Rotations.Rot0
         LastFlip = FlipMode.None
+        CurrRot = Rotations.Rot0
+        CurrFlip = FlipMode.None
+        UpdateModInfo()
         SetOrigin(-1)
     End Sub
 
@@ -88,7 +105,7 @@ Partial Public Class frmImage
     ''' <summary>Switches between the picture fitted to its box and its actual size.</summary>
     Private Sub tsbZoom_Click(sender As Object, e As EventArgs) Handles tsbZoom.Click
         ApplConst.AutoZoom = Not ApplConst.AutoZoom
-        tsbZoom.Checked = ApplConst.AutoZoom
+        tsbSetup_EnabledChanged(tsbZoom, EventArgs.Empty)
         Panel2.AutoScroll = Not ApplConst.AutoZoom
         picImage.Dock = If(ApplConst.AutoZoom, DockStyle.Fill, DockStyle.None)
         picImage.SizeMode = If(ApplConst.AutoZoom, PictureBoxSizeMode.Zoom, PictureBoxSizeMode.AutoSize)
@@ -96,11 +113,17 @@ Partial Public Class frmImage
 #End Region
 
 #Region "Rotate and flip"
-    ''' <summary>A sweep A1 to A2 (radians) mirrored across the angle Across: from the mirrored end to the mirrored start.</summary>
+    ''' <summary>
+    ''' A sweep A1 to A2 (radians) mirrored across the angle Across: from the mirrored end to the
+    ''' mirrored start, over the same sweep, so that a whole ellipse stays whole.
+    ''' </summary>
     Private Shared Sub Mirror(ByRef A1 As Single, ByRef A2 As Single, Across As Double)
-        Dim Start As Double = Across - A2, Finish As Double = Across - A1
-        A1 = CSng(If(Start < 0, Start + 2 * Math.PI, Start))
-        A2 = CSng(If(Finish < 0, Finish + 2 * Math.PI, Finish))
+        Dim Sweep As Double = A2 - A1
+        If Sweep <= 0 Then Sweep += 2 * Math.PI
+        Dim Start As Double = Across - A2
+        If Start < 0 Then Start += 2 * Math.PI
+        A1 = CSng(Start)
+        A2 = CSng(Start + Sweep)
     End Sub
 
     ''' <summary>
@@ -165,17 +188,49 @@ Partial Public Class frmImage
     Private Sub txtSoglia_Leave(sender As Object, e As EventArgs) Handles txtSoglia.Leave
         tbSoglia.Value = Math.Max(tbSoglia.Minimum, Math.Min(tbSoglia.Maximum, CInt(Val(txtSoglia.Text))))
         txtSoglia.Text = tbSoglia.Value.ToString
-        nudMaxSpeed.Value = Math.Max(nudMaxSpeed.Minimum, Math.Min(nudMaxSpeed.Maximum, ApplConst.MaxSpeed))
-        chkOverride_CheckedChanged(chkOverride, EventArgs.Empty)
         If ApplConst.originalImage Is Nothing Then Exit Sub
         Dim A As New ImgArray(New Bitmap(ApplConst.originalImage))
         A.Discretize(CByte(tbSoglia.Value))
         ShowAdjusted(A.Release())
     End Sub
 
+    ''' <summary>Moving the threshold slider does what leaving its box does.</summary>
+    Private Sub tbSoglia_Scroll(sender As Object, e As EventArgs) Handles tbSoglia.Scroll
+        txtSoglia.Text = tbSoglia.Value.ToString
+        txtSoglia_Leave(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' The gamma (in hundredths), brightness and contrast sliders: the adjusted picture is built
+    ''' anew from the original with all three, and each label shows its value.
+    ''' </summary>
+    Private Sub tBarAdjust_Scroll(sender As Object, e As EventArgs) Handles tBarGamma.Scroll, tBarBrightness.Scroll, tBarContrast.Scroll
+        lblGamma.Text = (tBarGamma.Value / 100).ToString
+        lblBrightness.Text = tBarBrightness.Value.ToString
+        lblContrast.Text = tBarContrast.Value.ToString
+        If ApplConst.originalImage Is Nothing Then Exit Sub
+        ShowAdjusted(imgAdjust(ApplConst.originalImage, CSng(tBarGamma.Value / 100), tBarBrightness.Value, tBarContrast.Value))
+    End Sub
+
+    ''' <summary>
+    ''' Contour keeps the outline: the black pixels that touch a lighter one than the threshold are
+    ''' first moved off pure black, which ImgArray.Contour whitens.
+    ''' </summary>
     Private Sub tsbContour_Click(sender As Object, e As EventArgs) Handles tsbContour.Click
         If ApplConst.adjustedImage Is Nothing Then Exit Sub
         Dim A As New ImgArray(New Bitmap(ApplConst.adjustedImage))
+        For Row As Integer = 0 To ApplConst.adjustedImage.Height - 1
+            For Col As Integer = 0 To ApplConst.adjustedImage.Width - 1
+                If A.GreyVal(Row, Col) = ImgArray.ImgColor.Black Then
+                    For Each Grey As Byte In A.GetMatrix(Row, Col)
+                        If Grey > tbSoglia.Value Then
+                            A.GreyVal(Row, Col) = 1
+                            Exit For
+                        End If
+                    Next
+                End If
+            Next
+        Next
         A.Contour()
         ShowAdjusted(A.Release())
     End Sub
@@ -184,10 +239,14 @@ Partial Public Class frmImage
     Private Sub cbDirthering_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbDirthering.SelectedIndexChanged
         If ApplConst.originalImage Is Nothing Then Exit Sub
         Select Case cbDirthering.SelectedIndex
-            Case 0 : ShowAdjusted(imgDirther(ApplConst.originalImage))
-            Case 1 : ShowAdjusted(New Bitmap(ApplConst.originalImage))
-            Case 2 : ShowAdjusted(FloydSteinbergDither.Process(ApplConst.originalImage, {Color.Black, Color.White}))
-            Case 3 : ShowAdjusted(FloydSteinbergDither.Process(ApplConst.originalImage, {Color.Black, Color.FromArgb(85, 85, 85), Color.FromArgb(170, 170, 170), Color.White}))
+            Case 0
+                ShowAdjusted(imgDirther(ApplConst.originalImage))
+            Case 1
+                ShowAdjusted(New Bitmap(ApplConst.originalImage))
+            Case 2
+                ShowAdjusted(FloydSteinbergDither.Process(ApplConst.originalImage, New Color() {Color.Black, Color.White}))
+            Case 3
+                ShowAdjusted(FloydSteinbergDither.Process(ApplConst.originalImage, New Color() {Color.Black, Color.FromArgb(85, 85, 85), Color.FromArgb(170, 170, 170), Color.White}))
         End Select
     End Sub
 #End Region
@@ -232,18 +291,37 @@ Partial Public Class frmImage
 
 #Region "Picture"
     ''' <summary>Where the picture stands in its box: fitted and centred when zoomed, else at the top left, a pixel a pixel.</summary>
-    Private Function Shown() As RectangleF
+    Private Function PictureBounds() As RectangleF
         If picImage.SizeMode <> PictureBoxSizeMode.Zoom Then Return New RectangleF(PointF.Empty, picImage.Image.Size)
         Dim Sc As Single = Math.Min(picImage.Width / picImage.Image.Width, picImage.Height / picImage.Image.Height)
         Return New RectangleF((picImage.Width - picImage.Image.Width * Sc) / 2, (picImage.Height - picImage.Image.Height * Sc) / 2, picImage.Image.Width * Sc, picImage.Image.Height * Sc)
     End Function
 
-    ''' <summary>Keeps the point last clicked, in pixels from the picture's lower left corner, and shows it in mm.</summary>
+    ''' <summary>
+    ''' From the box to the coordinates (mm) that the generated code reaches: through the picture's
+    ''' pixels to the size set and the origin, or for a drawing to its plot's scale.
+    ''' </summary>
+    Private Function BoxToMm() As Drawing2D.Matrix
+        Dim R As RectangleF = PictureBounds()
+        Dim W As Single = picImage.Image.Width, H As Single = picImage.Image.Height
+        Dim M As Drawing2D.Matrix
+        If DXFMode Then
+            Dim S As Single = CSng(1 / (DXF_Lib.Scaling * DXF_Lib.Units * DXF_Lib.DXF_Scale))
+            M = New Drawing2D.Matrix(S, 0, 0, -S, OriginX - dxfOffset * S, OriginY + (H - 1 + dxfOffset) * S)
+        Else
+            M = New Drawing2D.Matrix(ImgWidth / W, 0, 0, -ImgHeight / H, OriginX, OriginY + ImgHeight)
+        End If
+        M.Multiply(New Drawing2D.Matrix(W / R.Width, 0, 0, H / R.Height, -R.X * W / R.Width, -R.Y * H / R.Height))
+        Return M
+    End Function
+
+    ''' <summary>Keeps the point last clicked, in steps of the resolution from the robot's zero, and shows it in mm.</summary>
     Private Sub picImage_MouseDown(sender As Object, e As MouseEventArgs) Handles picImage.MouseDown
         If picImage.Image Is Nothing Then Exit Sub
-        Dim R As RectangleF = Shown()
-        LastClick.X = CInt((e.X - R.X) * picImage.Image.Width / R.Width)
-        LastClick.Y = CInt((R.Bottom - e.Y) * picImage.Image.Height / R.Height)
+        Dim P() As PointF = {New PointF(e.X, e.Y)}
+        BoxToMm().TransformPoints(P)
+        LastClick.X = CInt(P(0).X / Resolution)
+        LastClick.Y = CInt(P(0).Y / Resolution)
         txtCoord.Text = "X " & Format(LastClick.X * Resolution, "0.0") & " Y " & Format(LastClick.Y * Resolution, "0.0")
     End Sub
 
@@ -254,49 +332,71 @@ Partial Public Class frmImage
     ''' <summary>Marks the point last clicked with a small cross.</summary>
     Private Sub picImage_Paint(sender As Object, e As PaintEventArgs) Handles picImage.Paint
         If picImage.Image Is Nothing OrElse txtCoord.Text = "" Then Exit Sub
-        Dim R As RectangleF = Shown()
-        Dim X As Single = R.X + LastClick.X * R.Width / picImage.Image.Width, Y As Single = R.Bottom - LastClick.Y * R.Height / picImage.Image.Height
-        e.Graphics.DrawLine(Pens.Red, X - 5, Y, X + 5, Y)
-        e.Graphics.DrawLine(Pens.Red, X, Y - 5, X, Y + 5)
+        Dim M As Drawing2D.Matrix = BoxToMm()
+        Dim P() As PointF = {New PointF(LastClick.X * Resolution, LastClick.Y * Resolution)}
+        M.Invert()
+        M.TransformPoints(P)
+        e.Graphics.DrawLine(Pens.Red, P(0).X - 5, P(0).Y, P(0).X + 5, P(0).Y)
+        e.Graphics.DrawLine(Pens.Red, P(0).X, P(0).Y - 5, P(0).X, P(0).Y + 5)
     End Sub
 #End Region
 
 #Region "Scan modes"
     Private Sub tsbMode_Click(sender As Object, e As EventArgs) Handles tsbBiDir.Click, tsbMonoDir.Click, tsbSilhouette.Click, tsbEdge.Click, tsbDXF.Click, tsbDotMode.Click, tsbAddBorder.Click, tsbScanHor.Click, tsbScanDiag.Click, tsbScanVert.Click
-        Select Case True
-            Case sender Is tsbBiDir, sender Is tsbMonoDir
-                ApplConst.TraceMode = TraceType.D2T_NQE
-                BiDir = sender Is tsbBiDir
-            Case sender Is tsbSilhouette : ApplConst.TraceMode = TraceType.JARVIS_March
-            Case sender Is tsbEdge : ApplConst.TraceMode = TraceType.CANNY_Edge
-            Case sender Is tsbDXF : ApplConst.TraceMode = TraceType.NC2CL_NQE
-            Case sender Is tsbDotMode : ApplConst.DotMode = Not ApplConst.DotMode
-            Case sender Is tsbAddBorder : ApplConst.WhiteBorder = Not ApplConst.WhiteBorder
-            Case sender Is tsbScanHor : ApplConst.PatternMode = PatternType.Horizontal
-            Case sender Is tsbScanDiag : ApplConst.PatternMode = PatternType.Sinusoidal
-            Case sender Is tsbScanVert : ApplConst.PatternMode = PatternType.Single
-        End Select
+        If sender Is tsbBiDir OrElse sender Is tsbMonoDir Then
+            ApplConst.TraceMode = TraceType.D2T_NQE
+            BiDir = sender Is tsbBiDir
+        ElseIf sender Is tsbSilhouette Then
+            ApplConst.TraceMode = TraceType.JARVIS_March
+        ElseIf sender Is tsbEdge Then
+            ApplConst.TraceMode = TraceType.CANNY_Edge
+        ElseIf sender Is tsbDXF Then
+            ApplConst.TraceMode = TraceType.NC2CL_NQE
+        ElseIf sender Is tsbDotMode Then
+            ApplConst.DotMode = Not ApplConst.DotMode
+        ElseIf sender Is tsbAddBorder Then
+            ApplConst.WhiteBorder = Not ApplConst.WhiteBorder
+        ElseIf sender Is tsbScanHor Then
+            ApplConst.PatternMode = PatternType.Horizontal
+        ElseIf sender Is tsbScanDiag Then
+            ApplConst.PatternMode = PatternType.Sinusoidal
+        ElseIf sender Is tsbScanVert Then
+            ApplConst.PatternMode = PatternType.Single
+        End If
         SetValidTSButtons()
         InvalidateGCode()
     End Sub
 
-    ''' <summary>A scan button shows as checked when it is enabled and its mode is chosen.</summary>
-    Private Sub tsbSetup_EnabledChanged(sender As Object, e As EventArgs) Handles tsbBiDir.EnabledChanged, tsbMonoDir.EnabledChanged, tsbSilhouette.EnabledChanged, tsbScanHor.EnabledChanged, tsbScanDiag.EnabledChanged, tsbScanVert.EnabledChanged, tsbDotMode.EnabledChanged, tsbAddBorder.EnabledChanged
+    ''' <summary>
+    ''' A button shows as checked when it is enabled and its mode is chosen (Zoom while the zoom is
+    ''' on); the buttons that only act are never checked.
+    ''' </summary>
+    Private Sub tsbSetup_EnabledChanged(sender As Object, e As EventArgs) Handles tsbBiDir.EnabledChanged, tsbMonoDir.EnabledChanged, tsbSilhouette.EnabledChanged, tsbEdge.EnabledChanged, tsbScanHor.EnabledChanged, tsbScanDiag.EnabledChanged, tsbScanVert.EnabledChanged, tsbDotMode.EnabledChanged, tsbAddBorder.EnabledChanged, tsbZoom.EnabledChanged, tsbInvert.EnabledChanged, tsbContour.EnabledChanged
         Dim B As ToolStripButton = CType(sender, ToolStripButton)
-        Dim Chosen As Boolean
-        Select Case True
-            Case B Is tsbBiDir : Chosen = ApplConst.TraceMode <> TraceType.JARVIS_March And BiDir
-            Case B Is tsbMonoDir : Chosen = ApplConst.TraceMode <> TraceType.JARVIS_March And Not BiDir
-            Case B Is tsbSilhouette : Chosen = ApplConst.TraceMode = TraceType.JARVIS_March
-            Case B Is tsbScanHor : Chosen = ApplConst.PatternMode = PatternType.Horizontal
-            Case B Is tsbScanDiag : Chosen = ApplConst.PatternMode = PatternType.Sinusoidal
-            Case B Is tsbScanVert : Chosen = ApplConst.PatternMode = PatternType.Single
-            Case B Is tsbDotMode : Chosen = ApplConst.DotMode
-            Case B Is tsbAddBorder : Chosen = ApplConst.WhiteBorder
-        End Select
+        Dim Chosen As Boolean = False
+        If B Is tsbBiDir Then
+            Chosen = ApplConst.TraceMode <> TraceType.JARVIS_March And BiDir
+        ElseIf B Is tsbMonoDir Then
+            Chosen = ApplConst.TraceMode <> TraceType.JARVIS_March And Not BiDir
+        ElseIf B Is tsbSilhouette Then
+            Chosen = ApplConst.TraceMode = TraceType.JARVIS_March
+        ElseIf B Is tsbEdge Then
+            Chosen = ApplConst.TraceMode = TraceType.CANNY_Edge
+        ElseIf B Is tsbScanHor Then
+            Chosen = ApplConst.PatternMode = PatternType.Horizontal
+        ElseIf B Is tsbScanDiag Then
+            Chosen = ApplConst.PatternMode = PatternType.Sinusoidal
+        ElseIf B Is tsbScanVert Then
+            Chosen = ApplConst.PatternMode = PatternType.Single
+        ElseIf B Is tsbDotMode Then
+            Chosen = ApplConst.DotMode
+        ElseIf B Is tsbAddBorder Then
+            Chosen = ApplConst.WhiteBorder
+        ElseIf B Is tsbZoom Then
+            Chosen = ApplConst.AutoZoom
+        End If
         B.Checked = B.Enabled And Chosen
         B.BackColor = If(B.Checked, Color.LightGreen, SystemColors.Control)
-        tsbEdge.Checked = ApplConst.TraceMode = TraceType.CANNY_Edge
     End Sub
 
     Private Sub tsbDXF_EnabledChanged(sender As Object, e As EventArgs) Handles tsbDXF.EnabledChanged

@@ -7,21 +7,27 @@ Partial Public Class frmImage
 #Region "Send"
     ''' <summary>Streams the code line by line, each waiting for its answer, nudRepeat times with nudPace seconds between.</summary>
     Private Sub tsbSend_Click(sender As Object, e As EventArgs) Handles tsbSend.Click
-        Dim Lines As List(Of String) = GCode.Select(Function(L) L.Trim).Where(Function(L) L <> "" AndAlso Not L.StartsWith("(") AndAlso Not L.StartsWith(";")).ToList
-        Dim Repeat As Integer = CInt(nudRepeat.Value), Pace As Integer = CInt(nudPace.Value)
+        Dim Lines As New List(Of String)
+        For Each Line As String In GCode
+            If Line.Trim <> "" AndAlso Not Line.Trim.StartsWith("(") AndAlso Not Line.Trim.StartsWith(";") Then Lines.Add(Line.Trim)
+        Next
         Break = False
         Pause = True
         Streaming = True
         tsbSend.Enabled = False
         tsbPause.Visible = True
         tsbHALT.Enabled = True
-        pb.Maximum = Lines.Count * Repeat + 1
+        pb.Maximum = Lines.Count * CInt(nudRepeat.Value) + 1
         pb.Value = 0
-        Dim T As New Threading.Thread(Sub() Stream(Lines, Repeat, Pace)) With {.IsBackground = True}
-        T.Start()
+        Dim T As New Threading.Thread(AddressOf Stream)
+        T.IsBackground = True
+        T.Start(New Object() {Lines, CInt(nudRepeat.Value), CInt(nudPace.Value)})
     End Sub
 
-    Private Sub Stream(Lines As List(Of String), Repeat As Integer, Pace As Integer)
+    ''' <summary>Sends the lines, the number of times and the seconds between them that State holds.</summary>
+    Private Sub Stream(State As Object)
+        Dim Lines As List(Of String) = CType(State, Object())(0)
+        Dim Repeat As Integer = CType(State, Object())(1), Pace As Integer = CType(State, Object())(2)
         Dim Sent As Integer = 0
         Dim Failed As String = ""
         Try
@@ -35,10 +41,7 @@ Partial Public Class frmImage
                     Loop
                     If Answer <> "ok" AndAlso Not Break Then Failed = Line & " : " & Answer
                     Sent += 1
-                    BeginInvoke(Sub()
-                                    pb.Value = Math.Min(pb.Maximum, Sent)
-                                    F_Main.Info("Sent " & Sent & " / " & Lines.Count * Repeat)
-                                End Sub)
+                    BeginInvoke(New Action(Of Integer, Integer)(AddressOf ShowSent), Sent, Lines.Count * Repeat)
                 Next
                 If Break Then Exit For
                 If R < Repeat Then Threading.Thread.Sleep(Pace * 1000)
@@ -46,14 +49,21 @@ Partial Public Class frmImage
         Catch ex As Exception
             Failed = "Send: " & ex.Message
         End Try
-        BeginInvoke(Sub()
-                        Streaming = False
-                        tsbSend.Enabled = Grbl.Connected And GCode.Count > 0
-                        tsbPause.Visible = False
-                        tsbHALT.Enabled = False
-                        ' The last error, if any, stays shown.
-                        If Failed <> "" Then F_Main.Info(Failed) Else If Break Then F_Main.Info("Halted")
-                    End Sub)
+        BeginInvoke(New Action(Of String)(AddressOf StreamDone), Failed)
+    End Sub
+
+    Private Sub ShowSent(Sent As Integer, Total As Integer)
+        pb.Value = Math.Min(pb.Maximum, Sent)
+        F_Main.Info("Sent " & Sent & " / " & Total)
+    End Sub
+
+    Private Sub StreamDone(Failed As String)
+        Streaming = False
+        tsbSend.Enabled = Grbl.Connected And GCode.Count > 0
+        tsbPause.Visible = False
+        tsbHALT.Enabled = False
+        ' The last error, if any, stays shown.
+        If Failed <> "" Then F_Main.Info(Failed) Else If Break Then F_Main.Info("Halted")
     End Sub
 
     ''' <summary>Feed hold, then resume on the next click.</summary>

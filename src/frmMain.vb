@@ -6,14 +6,14 @@ Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents stbStatus As New StatusStrip
-    Friend stbPanelInfo As New ToolStripStatusLabel With {.Spring = True, .TextAlign = ContentAlignment.MiddleLeft}
+    Friend stbPanelInfo As New ToolStripStatusLabel
     Friend stbPanelVersion As New ToolStripStatusLabel
     Friend WithEvents mnuMain As New MenuStrip
     Friend WithEvents mnuExit As New ToolStripMenuItem("Exit")
     Friend WithEvents mnuOptions As New ToolStripMenuItem("Options...")
     Friend WithEvents mnuColor As New ToolStripMenuItem("Colours...")
     Friend WithEvents mnuAbout As New ToolStripMenuItem("About...")
-    Private pnlHost As New Panel With {.Dock = DockStyle.Fill}
+    Private pnlHost As New Panel
     Public FImage As frmImage
 
     Private Delegate Sub _Info(ByVal Text As String)
@@ -21,6 +21,9 @@ Public Class frmMain
     Public Sub New()
         Text = "RobotLaser"
         Size = New Size(1024, 740)
+        stbPanelInfo.Spring = True
+        stbPanelInfo.TextAlign = ContentAlignment.MiddleLeft
+        pnlHost.Dock = DockStyle.Fill
         stbStatus.Items.AddRange(New ToolStripItem() {stbPanelInfo, stbPanelVersion})
         mnuMain.Items.Add(New ToolStripMenuItem("File", Nothing, mnuExit))
         mnuMain.Items.Add(New ToolStripMenuItem("Tools", Nothing, mnuOptions, mnuColor))
@@ -48,7 +51,10 @@ Public Class frmMain
             Return
         End If
         If FImage Is Nothing OrElse FImage.IsDisposed Then
-            FImage = New frmImage With {.TopLevel = False, .FormBorderStyle = FormBorderStyle.None, .Dock = DockStyle.Fill}
+            FImage = New frmImage
+            FImage.TopLevel = False
+            FImage.FormBorderStyle = FormBorderStyle.None
+            FImage.Dock = DockStyle.Fill
             pnlHost.Controls.Add(FImage)
         End If
         FImage.Show()
@@ -61,7 +67,7 @@ Public Class frmMain
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Form(0)
-        Grbl.Connect()
+        If Grbl.Connect() = "" Then Info("Not connected: " & Grbl.LastError)
     End Sub
 
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

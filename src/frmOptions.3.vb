@@ -295,6 +295,10 @@ Partial Public Class frmOptions
             lblClr(I).Top = lblColRef.Top + (I * 30)
             lblClr(I).Size = lblColRef.Size
         Next
+        ' The reference controls are only the rows' templates.
+        pbRef.Visible = False
+        txtClrRef.Visible = False
+        nudRef.Visible = False
         ' The Marlin choice is enabled only when the Option1 functionality flag is set.
         Me.rbFirmwareMarlin.Enabled = 0 <> (AppDesc.Functionality And AppDesc.FunctionalityType.Option1)
         Call FillForms()

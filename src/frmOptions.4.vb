@@ -40,10 +40,9 @@ Partial Public Class frmOptions
         FirmwareID = txtFirmwareID.Text
         FirmwareVersion = txtFwVersion.Text
         LaserMode = rbLaserMode.Checked
-        M106Std = rb106_255.Checked
-        Z0 = CInt(nudZ0.Value)
-        Z255 = CInt(nudZ255.Value)
-        ZFocus = CInt(nudZFocus.Value)
+        Z0 = CSng(nudZ0.Value)
+        Z255 = CSng(nudZ255.Value)
+        ZFocus = CSng(nudZFocus.Value)
         ' Grbl 1.x keeps its highest power ($30) and laser mode ($32) itself.
         If Connected AndAlso Grbl_1x Then
             If nudMaxPower.Value <> MaxPowerOld AndAlso Grbl.Send("$30=" & nudMaxPower.Value.ToString) = "ok" Then MaxPower = CInt(nudMaxPower.Value)
@@ -56,7 +55,13 @@ Partial Public Class frmOptions
         Footer = Rows(txtFooter.Text)
         Profiles = New List(Of String)
         For Each R As DataGridViewRow In dgvProfili.Rows
-            If Not R.IsNewRow AndAlso R.Cells(0).Value IsNot Nothing Then Profiles.Add(String.Join(" : ", R.Cells.Cast(Of DataGridViewCell).Select(Function(C) Convert.ToString(C.Value))))
+            If Not R.IsNewRow AndAlso R.Cells(0).Value IsNot Nothing Then
+                Dim Fields As New List(Of String)
+                For Each C As DataGridViewCell In R.Cells
+                    Fields.Add(Convert.ToString(C.Value))
+                Next
+                Profiles.Add(String.Join(" : ", Fields))
+            End If
         Next
         For I As Integer = 0 To 8
             LookupTable(I) = CInt(Val(Convert.ToString(dgvLookup.Item(1, I).Value)))
@@ -78,7 +83,11 @@ Partial Public Class frmOptions
     End Sub
 
     Private Shared Function Rows(Text As String) As List(Of String)
-        Return Text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(L) L.Trim).Where(Function(L) L <> "").ToList
+        Dim Out As New List(Of String)
+        For Each L As String In Text.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            If L.Trim <> "" Then Out.Add(L.Trim)
+        Next
+        Return Out
     End Function
 
     ''' <summary>The serial settings of the combos, "port,baud,parity,data bits,stop bits,handshake".</summary>
@@ -99,7 +108,8 @@ Partial Public Class frmOptions
     End Sub
 
     Private Sub btnBrowseFirmware_Click(sender As Object, e As EventArgs) Handles btnBrowseFirmware.Click
-        Using Dlg As New OpenFileDialog With {.Filter = "Firmware|*.hex|All|*.*"}
+        Using Dlg As New OpenFileDialog
+            Dlg.Filter = "Firmware|*.hex|All|*.*"
             If Dlg.ShowDialog() = DialogResult.OK Then txtFirmware.Text = Dlg.FileName
         End Using
     End Sub
@@ -113,8 +123,12 @@ Partial Public Class frmOptions
     ''' <summary>Runs avrdude on the configured port, closed meanwhile, and shows its output.</summary>
     Private Sub btnFlash_Click(sender As Object, e As EventArgs) Handles btnFlash.Click
         SerPort.Close()
+        Dim Info As New ProcessStartInfo("avrdude", FlashArguments())
+        Info.UseShellExecute = False
+        Info.RedirectStandardError = True
+        Info.RedirectStandardOutput = True
         Try
-            Using P As Process = Process.Start(New ProcessStartInfo("avrdude", FlashArguments()) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
+            Using P As Process = Process.Start(Info)
                 Dim Output As String = P.StandardError.ReadToEnd() & P.StandardOutput.ReadToEnd()
                 P.WaitForExit()
                 rtbResponse.Text = "avrdude " & FlashArguments() & vbLf & Output & vbLf & "exit code " & P.ExitCode
@@ -154,7 +168,7 @@ Partial Public Class frmOptions
         SerialPortCfg = PortCfg()
         Dim Welcome As String = Grbl.Connect()
         SerialPortCfg = Kept
-        rtbResponse.Text = If(Welcome = "", "No answer: " & Grbl.LastError, Welcome)
+        rtbResponse.Text = If(Welcome = "", "Not connected: " & Grbl.LastError, Welcome)
         picGreen.Visible = Welcome.StartsWith("Grbl")
         picYellow.Visible = Welcome <> "" And Not picGreen.Visible
         picRed.Visible = Welcome = ""
@@ -171,9 +185,11 @@ Partial Public Class frmOptions
     ''' <summary>Sends each value that differs from the controller's, and shows its answer.</summary>
     Private Sub btnSaveParam_Click(sender As Object, e As EventArgs) Handles btnSaveParam.Click
         For Each R As DataGridViewRow In dgvParam.Rows
-            Dim P As Grbl.ParamType = CurrParam.FirstOrDefault(Function(C) "$" & C.P = Convert.ToString(R.Cells(3).Value))
             Dim Value As String = Convert.ToString(R.Cells(2).Value).Replace(",", ".")
-            If P.Name IsNot Nothing AndAlso Val(Value) <> P.def Then R.Cells(4).Value = Grbl.Send(R.Cells(3).Value & "=" & Value)
+            For Each P As Grbl.ParamType In CurrParam
+                ' The controller's value is kept as a Single, so the typed one is compared as one.
+                If "$" & P.P = Convert.ToString(R.Cells(3).Value) AndAlso CSng(Val(Value)) <> P.def Then R.Cells(4).Value = Grbl.Send(R.Cells(3).Value & "=" & Value)
+            Next
         Next
         Grbl.ReadParams()
     End Sub
@@ -181,6 +197,11 @@ Partial Public Class frmOptions
     Private Sub btnDefault_Click(sender As Object, e As EventArgs) Handles btnDefault.Click
         Grbl.Send("$RST=$")
         btnLoadParam_Click(btnLoadParam, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>M106 S0-1 or S0-255: M106Std follows the choice.</summary>
+    Private Sub rb106_1_CheckedChanged(sender As Object, e As EventArgs) Handles rb106_1.CheckedChanged
+        M106Std = Not rb106_1.Checked
     End Sub
 
     Private Sub chkLaserMode_CheckedChanged(sender As Object, e As EventArgs) Handles chkLaserMode.CheckedChanged

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 Public Class frmPwrCurves
-  Private Name As String
+  Private Shadows Name As String
   Private Map(0 To 8) As Integer
 
   Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click

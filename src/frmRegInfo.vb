@@ -5,15 +5,26 @@
 Public Class frmRegInfo
     Inherits System.Windows.Forms.Form
 
-    Friend lblSerial As New Label With {.Location = New Point(12, 12), .AutoSize = True}
-    Friend lblAnswer As New Label With {.Location = New Point(12, 40), .AutoSize = True}
-    Friend WithEvents btnKey As New Button With {.Location = New Point(12, 70), .Size = New Size(120, 26), .Text = "Key..."}
-    Friend WithEvents btnClose As New Button With {.Location = New Point(150, 70), .Size = New Size(120, 26), .Text = "Close", .DialogResult = DialogResult.Cancel}
+    Friend lblSerial As New Label
+    Friend lblAnswer As New Label
+    Friend WithEvents btnKey As New Button
+    Friend WithEvents btnClose As New Button
 
     Public Sub New()
         Text = "Registration"
         ClientSize = New Size(290, 110)
         FormBorderStyle = FormBorderStyle.FixedDialog
+        lblSerial.Location = New Point(12, 12)
+        lblSerial.AutoSize = True
+        lblAnswer.Location = New Point(12, 40)
+        lblAnswer.AutoSize = True
+        btnKey.Location = New Point(12, 70)
+        btnKey.Size = New Size(120, 26)
+        btnKey.Text = "Key..."
+        btnClose.Location = New Point(150, 70)
+        btnClose.Size = New Size(120, 26)
+        btnClose.Text = "Close"
+        btnClose.DialogResult = DialogResult.Cancel
         Controls.AddRange(New Control() {lblSerial, lblAnswer, btnKey, btnClose})
         CancelButton = btnClose
     End Sub

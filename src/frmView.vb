@@ -90,7 +90,7 @@ Public Class frmView
                         ' the new S value.
                         If X1 <> X Or Y1 <> Y Or Z1 <> Z Then
                             G.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-                            G.DrawLine(P, X / ApplConst.Resolution, Bmp.Height - (Y / ApplConst.Resolution), X1 / ApplConst.Resolution, Bmp.Height - (Y1 / ApplConst.Resolution))
+                            G.DrawLine(P, X / ApplConst.Resolution, Bmp.Height - 1 - (Y / ApplConst.Resolution), X1 / ApplConst.Resolution, Bmp.Height - 1 - (Y1 / ApplConst.Resolution))
                             X = X1
                             Y = Y1
                             Z = Z1
@@ -114,7 +114,7 @@ Public Class frmView
 
     Private Sub frmView_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Inizializzazione Bitmap Area di Disegno
-        Bmp = New Bitmap(CInt(ApplConst.ImgWidth / ApplConst.Resolution), CInt(ApplConst.ImgHeight / ApplConst.Resolution))
+        Bmp = New Bitmap(CInt(ApplConst.ImgWidth / ApplConst.Resolution) + 1, CInt(ApplConst.ImgHeight / ApplConst.Resolution) + 1)
         picView.Image = Bmp
         picView.SizeMode = PictureBoxSizeMode.Zoom
 
@@ -152,7 +152,7 @@ Public Class frmView
 
     Private Sub btnRedraw_Click(sender As Object, e As EventArgs) Handles btnRedraw.Click
         ' A new bitmap clears the previous path before drawing again.
-        Bmp = New Bitmap(CInt(ApplConst.ImgWidth / ApplConst.Resolution), CInt(ApplConst.ImgHeight / ApplConst.Resolution))
+        Bmp = New Bitmap(CInt(ApplConst.ImgWidth / ApplConst.Resolution) + 1, CInt(ApplConst.ImgHeight / ApplConst.Resolution) + 1)
         picView.Image = Bmp
         picView.SizeMode = PictureBoxSizeMode.Zoom
         'Disegno Tracciato G-Code

@@ -72,7 +72,10 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
 
         Default Public Overloads ReadOnly Property Item(Name As String) As Series
             Get
-                Return Me.First(Function(S) S.Name = Name)
+                For Each S As Series In Me
+                    If S.Name = Name Then Return S
+                Next
+                Throw New InvalidOperationException("No series " & Name)
             End Get
         End Property
     End Class
@@ -102,14 +105,19 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
             Dim W As Integer = Width - 2 * M, H As Integer = Height - 2 * M
             If W <= 0 OrElse H <= 0 Then Return
             For Each S As Series In Series
-                Dim A As ChartArea = ChartAreas.FirstOrDefault(Function(C) C.Name = S.ChartArea)
+                Dim A As ChartArea = Nothing
+                For Each C As ChartArea In ChartAreas
+                    If C.Name = S.ChartArea Then A = C
+                Next
                 If A Is Nothing OrElse S.Points.Count < 2 Then Continue For
                 e.Graphics.DrawRectangle(Drawing.Pens.Gray, M, M, W, H)
                 e.Graphics.DrawString(A.AxisX.Title, Font, Drawing.Brushes.Black, M, Height - M + 4)
                 e.Graphics.DrawString(A.AxisY.Title, Font, Drawing.Brushes.Black, 2, 2)
-                Dim Pts = S.Points.Select(Function(P) New Drawing.PointF(
-                    CSng(M + W * (P.XValue - A.AxisX.Minimum) / (A.AxisX.Maximum - A.AxisX.Minimum)),
-                    CSng(M + H - H * (P.YValues(0) - A.AxisY.Minimum) / (A.AxisY.Maximum - A.AxisY.Minimum)))).ToArray
+                Dim Pts(S.Points.Count - 1) As Drawing.PointF
+                For I As Integer = 0 To S.Points.Count - 1
+                    Pts(I).X = CSng(M + W * (S.Points(I).XValue - A.AxisX.Minimum) / (A.AxisX.Maximum - A.AxisX.Minimum))
+                    Pts(I).Y = CSng(M + H - H * (S.Points(I).YValues(0) - A.AxisY.Minimum) / (A.AxisY.Maximum - A.AxisY.Minimum))
+                Next
                 e.Graphics.DrawLines(Drawing.Pens.Blue, Pts)
             Next
         End Sub

@@ -5,8 +5,8 @@ Namespace Source.Marlin
     Public Module MarlinCfg
         Public LaserMode As Boolean
         Public M106Std As Boolean
-        Public Z0 As Integer
-        Public Z255 As Integer
-        Public ZFocus As Integer
+        Public Z0 As Single
+        Public Z255 As Single
+        Public ZFocus As Single
     End Module
 End Namespace

@@ -5,6 +5,7 @@
 ''' Welcome line at start and after a reset (Ctrl-X); "ok" for each G-code line, "error:n" for what
 ''' it does not take; status reports for "?"; feed hold "!" and resume "~" (no "ok" while held);
 ''' "$$" settings, "$n=v", "$X" unlock, "$RST=$" defaults. A reset during a job leaves it in alarm.
+''' Its arguments, where there are any, are the welcome line instead of GRBL's (a Marlin one, say).
 ''' </summary>
 Module Program
     Private ReadOnly Defaults As New SortedDictionary(Of Integer, String) From {
@@ -21,9 +22,13 @@ Module Program
     Private ReadOnly Out As IO.Stream = Console.OpenStandardOutput()
     Private ReadOnly Running As New Threading.ManualResetEvent(True)
     Private ReadOnly Queue As New Concurrent.BlockingCollection(Of String)
+    Private WelcomeLine As String = "Grbl 1.1h ['$' for help]"
 
     Private Sub Send(Text As String)
-        Dim B() As Byte = Text.Select(Function(C) CByte(AscW(C) And 255)).ToArray
+        Dim B(Text.Length - 1) As Byte
+        For I As Integer = 0 To Text.Length - 1
+            B(I) = CByte(AscW(Text(I)) And 255)
+        Next
         SyncLock Out
             Out.Write(B, 0, B.Length)
             Out.Write({13, 10}, 0, 2)
@@ -33,21 +38,24 @@ Module Program
 
     Private Sub Welcome()
         Send("")
-        Send("Grbl 1.1h ['$' for help]")
+        Send(WelcomeLine)
     End Sub
 
-    Sub Main()
+    ''' <summary>Lines are answered in order, one at a time, and not while held.</summary>
+    Private Sub Work()
+        For Each L As String In Queue.GetConsumingEnumerable()
+            Running.WaitOne()
+            Busy = True
+            Send(Answer(L))
+            Busy = Queue.Count > 0
+        Next
+    End Sub
+
+    Sub Main(Args() As String)
+        If Args.Length > 0 Then WelcomeLine = String.Join(" ", Args)
         Dim Input As IO.Stream = Console.OpenStandardInput()
         Dim Line As New Text.StringBuilder
-        ' Lines are answered in order, one at a time, and not while held.
-        Dim Worker As New Threading.Thread(Sub()
-                                               For Each L As String In Queue.GetConsumingEnumerable()
-                                                   Running.WaitOne()
-                                                   Busy = True
-                                                   Send(Answer(L))
-                                                   Busy = Queue.Count > 0
-                                               Next
-                                           End Sub)
+        Dim Worker As New Threading.Thread(AddressOf Work)
         Worker.Start()
         Welcome()
         Do

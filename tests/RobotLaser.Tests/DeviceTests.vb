@@ -14,16 +14,22 @@ Public Class DeviceTests
         MyBase.New("SerTimeOut=0.5", "SerialPortCfg=" & Pty & ",115200,None,8,One,None")
     End Sub
 
+    ''' <summary>socat joining the stand-in, started with Args, to the pseudo-terminal Link.</summary>
+    Private Shared Function StandIn(Link As String, ParamArray Args() As String) As Process
+        IO.File.Delete(Link)
+        Dim Info As New ProcessStartInfo("socat", "-d PTY,raw,echo=0,min=0,time=5,link=" & Link & " EXEC:""mono " & String.Join(" ", {IO.Path.Combine(Program.Dir, "GrblStandIn.exe")}.Concat(Args)) & """") With {.UseShellExecute = False, .RedirectStandardError = True}
+
+        StandIn = Process.Start(Info)
+        Assert.That(WaitFor(Function() IO.File.Exists(Link)), Iz.True, "socat made no pseudo-terminal")
+    End Function
+
     <OneTimeSetUp>
     Public Sub StartStandIn()
-        IO.File.Delete(Pty)
-        Dim Info As New ProcessStartInfo("socat", "-d PTY,raw,echo=0,min=0,time=5,link=" & Pty & " EXEC:""mono " & IO.Path.Combine(Program.Dir, "GrblStandIn.exe") & """") With {.UseShellExecute = False, .RedirectStandardError = True}
-        Socat = Process.Start(Info)
+        Socat = StandIn(Pty)
         AddHandler Socat.ErrorDataReceived, Sub(S, E)
                                                  If E.Data IsNot Nothing AndAlso E.Data.StartsWith("> ") Then SyncLock Received : Received.Add(E.Data.Substring(2)) : End SyncLock
                                              End Sub
         Socat.BeginErrorReadLine()
-        Assert.That(WaitFor(Function() IO.File.Exists(Pty)), Iz.True, "socat made no pseudo-terminal")
         ' Waits for the stand-in to answer a reset, however long it takes to start.
         SerialPortCfg = Pty & ",115200,None,8,One,None"
         SerPort.Open()
@@ -63,6 +69,7 @@ Public Class DeviceTests
     <Test>
     Public Sub StartConnectsAndReadsVersionAndSettings()
         Assert.That(Grbl.Connected, Iz.True)
+        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("Ready"))
         Assert.That(ApplConst.FirmwareVersion, Iz.EqualTo("1.1h"))
         Assert.That(ApplConst.FirmwareGRBL, Iz.True)
         Assert.That(Grbl.Grbl_1x, Iz.True)
@@ -137,13 +144,23 @@ Public Class DeviceTests
         Assert.That(Welcome, Does.StartWith("Grbl 1.1h"))
         Assert.That(Green, Iz.True)
         Assert.That(Rows, Iz.EqualTo(34))
-        Assert.That(Got(Function(L) L.Contains("$30=600")), Has.Member("$30=600"))
+        Assert.That(Got(Function(L) L.Contains("$30=600")).Where(Function(L) L.Contains("=")), Iz.EqualTo({"$30=600"}), "only the changed setting is written")
         Assert.That(Grbl.MaxPower, Iz.EqualTo(600))
         Assert.That(Grbl.Send("$RST=$"), Iz.EqualTo("ok"))
     End Sub
 
     <Test>
+    Public Sub AWelcomeNamingMarlinLeavesTheUnregisteredProgramOnGrbl()
+        Dim Marlin As Process = StandIn(Pty & "M", "Marlin 2.1.2")
+        SerialPortCfg = Pty & "M,115200,None,8,One,None"
+        Assert.That(WaitFor(Function() Grbl.Connect() = "Marlin 2.1.2", 20), Iz.True)
+        Marlin.Kill()
+        Assert.That(Grbl.Connected And ApplConst.FirmwareGRBL, Iz.True)
+    End Sub
+
+    <Test>
     Public Sub FrameAndMovesGoToTheirPlaces()
+
         Dim Path As String = IO.Path.Combine(Program.Dir, "frame.nc")
         IO.File.WriteAllLines(Path, {"G0 X2 Y3", "G1 X12 Y8 S100"})
         F.LoadGCode(Path)

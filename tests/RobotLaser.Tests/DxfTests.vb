@@ -13,7 +13,7 @@ Public Class DxfTests
             "0", "LINE", "8", "Cut", "10", "0", "20", "0", "11", "10", "21", "5",
             "0", "ARC", "8", "Cut", "10", "5", "20", "5", "40", "2", "50", "0", "51", "90",
             "0", "CIRCLE", "8", "Mark", "10", "20", "20", "10", "40", "3",
-            "0", "ELLIPSE", "8", "Mark", "10", "10", "20", "20", "11", "4", "21", "0", "40", "0.5", "41", "0", "42", "6.283185",
+            "0", "ELLIPSE", "8", "Mark", "10", "10", "20", "20", "11", "4", "21", "0", "40", "0.5", "41", "0", "42", "6.283185307179586",
             "0", "LWPOLYLINE", "8", "Cut", "90", "3", "70", "1", "10", "0", "20", "30", "42", "1", "10", "4", "20", "30", "10", "4", "20", "34",
             "0", "TEXT", "8", "Mark", "10", "1", "20", "1", "1", "hello",
             "0", "ENDSEC", "0", "EOF"}
@@ -40,15 +40,18 @@ Public Class DxfTests
         Assert.That({DXF_Lib.MinX, DXF_Lib.MaxX, DXF_Lib.MinY, DXF_Lib.MaxY}, Iz.EqualTo({0, 230000, 0, 340000}))
         Assert.That(Field(F, "txtWidth").Text, Iz.EqualTo("23"))
         Assert.That(F.tsbGenerate.Enabled And F.tsbDXF.Checked, Iz.True)
+        Assert.That(F.tsbEdge.Enabled, Iz.False, "Edge is a picture mode")
         Dim Colours As New HashSet(Of Integer)
         Dim B As Bitmap = CType(F.picImage.Image, Bitmap)
         For Y As Integer = 0 To B.Height - 1
             For X As Integer = 0 To B.Width - 1
-                Colours.Add(B.GetPixel(X, Y).ToArgb)
+                Colours.Add(Color.FromArgb(255, B.GetPixel(X, Y)).ToArgb)
             Next
         Next
         Assert.That(Colours, Has.Member(Color.Red.ToArgb))
         Assert.That(Colours, Has.Member(Color.Black.ToArgb))
+        ' The line on the drawing's lowest Y is drawn on the bottom row.
+        Assert.That(B.GetPixel(1, B.Height - 1).A, Iz.GreaterThan(0))
     End Sub
 
     <Test>
@@ -76,6 +79,34 @@ Public Class DxfTests
         Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(100000))
         Click(F.tsbReload)
         Assert.That(F.tslModInfo.Text, Does.Contain("None"))
+        ' A drawing loaded after a flip starts unflipped, and its first flip flips it.
+        Click(F.tsbFlipHor)
+        F.LoadFile(Drawing())
+        Assert.That(F.tslModInfo.Text, Does.Contain("None"))
+        Click(F.tsbFlipHor)
+        Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(-100000))
+    End Sub
+
+    <Test>
+    Public Sub EllipseHasItsOwnExtentAndStaysWholeWhenFlipped()
+        Dim Path As String = IO.Path.Combine(Program.Dir, "ellipse.dxf")
+        IO.File.WriteAllLines(Path, {"0", "SECTION", "2", "ENTITIES", "0", "ELLIPSE", "8", "0", "10", "0", "20", "0", "11", "10", "21", "0", "40", "0.5", "0", "ENDSEC", "0", "EOF"})
+        F.LoadFile(Path)
+        Assert.That({Field(F, "txtWidth").Text, Field(F, "txtHeight").Text}, Iz.EqualTo({"20", "10"}))
+        For Each Flip As ToolStripButton In {F.tsbFlipHor, F.tsbFlipVert}
+            Click(Flip)
+            Click(F.tsbGenerate)
+            Assert.That(FindDrawArea(CType(Field(F, "GCode"), List(Of String))).Area.Size, Iz.EqualTo(New SizeF(20, 10)))
+        Next
+    End Sub
+
+    <Test>
+    Public Sub EmptyDrawingLeavesTheProgramRunning()
+        Dim Path As String = IO.Path.Combine(Program.Dir, "empty.dxf")
+        IO.File.WriteAllText(Path, "")
+        F.LoadFile(Path)
+        Click(F.tsbGenerate)
+        Assert.That(ApplConst.F_Main.Visible And F.tsbViewGCode.Enabled, Iz.True)
     End Sub
 
     <Test>

@@ -6,12 +6,12 @@ Public Class GCodeTests
         MyBase.New("Resolution=1")
     End Sub
 
-    ''' <summary>4 x 2 pixels: the top row black, black, black, white; the bottom row white, grey, grey, white.</summary>
+    ''' <summary>4 x 2 pixels: the top row black; the bottom row white, grey, grey, white.</summary>
     Private Shared Function Greys() As String
         Dim B As New Bitmap(4, 2)
         Dim Grey As Color = Color.FromArgb(128, 128, 128)
         For X As Integer = 0 To 3
-            B.SetPixel(X, 0, If(X < 3, Color.Black, Color.White))
+            B.SetPixel(X, 0, Color.Black)
             B.SetPixel(X, 1, If(X = 1 Or X = 2, Grey, Color.White))
         Next
         Dim Path As String = IO.Path.Combine(Program.Dir, "greys.png")
@@ -23,21 +23,76 @@ Public Class GCodeTests
         Return CType(Field(F, "GCode"), List(Of String)).Select(Function(L) L.Trim).ToList
     End Function
 
+    ''' <summary>
+    ''' 12 x 10 pixels, white with a black L: a bar down columns 2-3 (rows 2-7) and a foot along rows
+    ''' 6-7 (columns 2-9).
+    ''' </summary>
+    Private Shared Function Ell() As String
+        Dim B As New Bitmap(12, 10)
+        Using G As Graphics = Graphics.FromImage(B)
+            G.Clear(Color.White)
+            G.FillRectangle(Brushes.Black, 2, 2, 2, 6)
+            G.FillRectangle(Brushes.Black, 2, 6, 8, 2)
+        End Using
+        Dim Path As String = IO.Path.Combine(Program.Dir, "ell.png")
+        B.Save(Path, Imaging.ImageFormat.Png)
+        Return Path
+    End Function
+
+    ''' <summary>
+    ''' The pixels (row from the top, column) that the code burns, at full power: the rows of the
+    ''' raster spread over the 10 mm height, or the dots crossed corner to corner by diagonals.
+    ''' </summary>
+    Private Function Burnt(Diagonal As Boolean) As Boolean(,)
+        Dim Map(9, 11) As Boolean
+        Dim X, Y As Double
+        For Each L As String In Code()
+            Dim NX As Double = X, NY As Double = Y
+            Dim P As GCPoint = Run(F, "gcExtract", L)
+            If P.X >= 0 Then NX = P.X
+            If P.Y >= 0 Then NY = P.Y
+            If L.StartsWith("G1") AndAlso P.S > 0 Then
+                Assert.That(P.S, Iz.EqualTo(1000), L)
+                For T As Integer = 0 To CInt(Math.Abs(NX - X)) - 1
+                    Dim MX As Double = Math.Min(X, NX) + T + 0.5, MY As Double = If(Diagonal, Math.Min(Y, NY) + T + 0.5, Y * 9 / 10)
+                    Map(9 - CInt(Math.Floor(MY + If(Diagonal, 0, 0.5))), CInt(Math.Floor(MX))) = True
+                Next
+            End If
+            X = NX
+            Y = NY
+        Next
+        Return Map
+    End Function
+
+    Private Shared Function Rows(Map(,) As Boolean) As String()
+        Dim R(9) As String
+        For Row As Integer = 0 To 9
+            For Col As Integer = 0 To 11
+                R(Row) &= If(Map(Row, Col), "#", ".")
+            Next
+        Next
+        Return R
+    End Function
+
+    Private Shared ReadOnly Dark() As String = {"............", "............", "..##........", "..##........", "..##........", "..##........", "..########..", "..########..", "............", "............"}
+
     <Test>
-    Public Sub PictureGivesARasterWithPowerPerGreyMergedIntoRuns()
+    Public Sub PictureGivesARasterWithPowerPerGreyMergedIntoRunsAndKeepsItsSize()
         F.LoadFile(Greys())
         Click(F.tsbMonoDir)
         Click(F.tsbGenerate)
+        Click(F.tsbGenerate)
+        Assert.That({Field(F, "txtWidth").Text, Field(F, "txtHeight").Text}, Iz.EqualTo({"4", "2"}), "generating again keeps the size")
         Dim L As List(Of String) = Code()
         Assert.That(L.Take(3), Iz.EqualTo({"G21", "G90", "M4 S0"}))
         Assert.That(L, Has.Member("(<RASTER> MODE OPTIMIZED)"))
         Assert.That(L.Where(Function(X) X.StartsWith("(START H")).Count, Iz.EqualTo(2))
-        ' The bottom row, from where the head stands: white, two greys at 502, white.
-        Dim Bottom As Integer = L.IndexOf("(START H)")
+        ' The bottom row, from the origin: white, two greys at 502, white.
+        Dim Bottom As Integer = L.IndexOf("G0 X0 Y0 S0")
         Assert.That(L.Skip(Bottom + 1).Take(4).ToArray, Iz.EqualTo({"G1 X1 S0", "G1 X2 S502", "G1 X3 S502", "G1 X4 S0"}))
-        ' The top row: the three black dots burn as one run from X1 to X3 at full power.
-        Dim Top As Integer = L.IndexOf("G0 X0 Y1 S0")
-        Assert.That(L.Skip(Top + 1).Take(3).ToArray, Iz.EqualTo({"G1 X1 S1000", "G1 X3 S1000", "G1 X4 S0"}))
+        ' The top row, at the top of the size set: the black dots burn as one run over the whole width.
+        Dim Top As Integer = L.IndexOf("G0 X0 Y2 S0")
+        Assert.That(L.Skip(Top + 1).Take(3).ToArray, Iz.EqualTo({"G1 X1 S1000", "G1 X4 S1000", "(END H)"}))
         Assert.That(L.Last, Iz.EqualTo("G0 X0 Y0"))
         Assert.That(F.tsbSaveGCode.Enabled And F.tsbViewGCode.Enabled And F.tsbCornice.Enabled, Iz.True)
         Assert.That(F.tsbSend.Enabled, Iz.False)
@@ -47,13 +102,77 @@ Public Class GCodeTests
     Public Sub BothDirectionsAndDotModeKeepEveryDot()
         F.LoadFile(Greys())
         Click(F.tsbBiDir)
+        Click(F.tsbGenerate)
+        ' The second row runs back from X4 and burns the whole width.
+        Dim L As List(Of String) = Code()
+        Dim Top As Integer = L.IndexOf("G0 X4 Y2 S0")
+        Assert.That(L.Skip(Top + 1).Take(3).ToArray, Iz.EqualTo({"G1 X3 S1000", "G1 X0 S1000", "(END H)"}))
         Click(F.tsbDotMode)
         Click(F.tsbGenerate)
-        Dim L As List(Of String) = Code()
+        L = Code()
         Click(F.tsbDotMode)
-        ' The second row runs back from X4, a dot at each step.
-        Dim Top As Integer = L.IndexOf("G0 X4 Y1 S0")
-        Assert.That(L.Skip(Top + 1).Take(4).ToArray, Iz.EqualTo({"G1 X3 S0", "G1 X2 S1000", "G1 X1 S1000", "G1 X0 S1000"}))
+        ' Without Dot2Line, a dot at each step.
+        Top = L.IndexOf("G0 X4 Y2 S0")
+        Assert.That(L.Skip(Top + 1).Take(4).ToArray, Iz.EqualTo({"G1 X3 S1000", "G1 X2 S1000", "G1 X1 S1000", "G1 X0 S1000"}))
+    End Sub
+
+    <Test>
+    Public Sub SilhouetteBurnsTheRegionInsideTheOutlineOfTheDarkPixels()
+        F.LoadFile(Ell())
+        Click(F.tsbSilhouette)
+        Click(F.tsbGenerate)
+        Dim Map(,) As Boolean = Burnt(False)
+        Click(F.tsbBiDir)
+        ' The L's outline cuts across its inner corner, from the bar's top right to the foot's end.
+        Assert.That(Rows(Map), Iz.EqualTo({"............", "............", "..##........", "..###.......", "..#####.....", "..######....", "..########..", "..########..", "............", "............"}))
+    End Sub
+
+    <Test>
+    Public Sub EdgeBurnsTheOutlineOfTheDarkPixels()
+        F.LoadFile(Ell())
+        Click(F.tsbEdge)
+        Click(F.tsbGenerate)
+        Dim Map(,) As Boolean = Burnt(False)
+        Click(F.tsbBiDir)
+        Click(F.tsbGenerate)
+        Assert.That(Rows(Map), Iz.Not.EqualTo(Rows(Burnt(False))), "Edge differs from the plain raster")
+        For Row As Integer = 0 To 9
+            For Col As Integer = 0 To 11
+                ' A pixel is by the L's edge when the L holds some but not all of the 5 x 5 block
+                ' round it (the smoothing moves an edge by up to a pixel).
+                Dim Inside As Integer = 0
+                For R As Integer = Row - 2 To Row + 2
+                    For C As Integer = Col - 2 To Col + 2
+                        If R >= 0 AndAlso R <= 9 AndAlso C >= 0 AndAlso C <= 11 AndAlso Dark(R)(C) = "#"c Then Inside += 1
+                    Next
+                Next
+                If Map(Row, Col) Then Assert.That(Inside, Iz.InRange(1, 24), "burnt off the edge at " & Row & ", " & Col)
+            Next
+        Next
+        ' Each side of the L has its edge burnt.
+        Assert.That(Map(3, 1) Or Map(3, 2), Iz.True)
+
+        Assert.That(Map(3, 3) Or Map(3, 4), Iz.True)
+        Assert.That(Map(5, 6) Or Map(6, 6), Iz.True)
+        Assert.That(Map(7, 6) Or Map(8, 6), Iz.True)
+    End Sub
+
+    <Test>
+    Public Sub DiagonalDotsCrossThePictureAt45Degrees()
+        F.LoadFile(Ell())
+        Click(F.tsbDotMode)
+        Click(F.tsbScanDiag)
+        Click(F.tsbGenerate)
+        Dim X As Single = 0, Y As Single = 0
+        For Each L As String In Code()
+            Dim P As GCPoint = Run(F, "gcExtract", L)
+            If L.StartsWith("G1") Then Assert.That(Math.Abs(P.X - X), Iz.EqualTo(Math.Abs(P.Y - Y)).And.EqualTo(1), L)
+            If P.X >= 0 Then X = P.X
+            If P.Y >= 0 Then Y = P.Y
+        Next
+        Assert.That(Rows(Burnt(True)), Iz.EqualTo(Dark))
+        Click(F.tsbScanHor)
+        Click(F.tsbDotMode)
     End Sub
 
     <Test>
@@ -69,14 +188,19 @@ Public Class GCodeTests
         Dim Path As String = IO.Path.Combine(Program.Dir, "saved.nc")
         F.SaveGCode(Path)
         Dim L() As String = IO.File.ReadAllLines(Path).Select(Function(X) X.Trim).ToArray
+        ' The first row stands at the origin, its move at full speed and its dots at the feed set.
+        Dim First As Integer = Array.IndexOf(L, "G0 X10 Y20 S0")
+        Assert.That(L.Skip(First - 1).Take(4).ToArray, Iz.EqualTo({"F3000", "G0 X10 Y20 S0", "F800", "G1 X11 S0"}))
         ' Set_P_S leaves two spaces before the S it writes.
-        Assert.That(L, Has.Member("G1 X11  S500"))
         Assert.That(L, Has.Member("G1 X12  S251"))
-        Assert.That(L, Has.Member("F800"))
+        Assert.That(L, Has.Member("G0 X10 Y22 S0"))
+        Assert.That(L, Has.Member("G1 X14  S500"))
         Assert.That(L, Has.No.Member("G1 X1 S1000"))
+        Assert.That(FindDrawArea(New List(Of String)(L)).Area, Iz.EqualTo(New RectangleF(10, 20, 4, 2)), "the frame runs round the picture")
         F.LoadGCode(Path)
         Assert.That(Code(), Iz.EqualTo(L.Where(Function(X) X <> "").ToList))
         Assert.That(Field(F, "txtWidth").Text, Iz.EqualTo("4"))
+        Assert.That(Field(F, "txtHeight").Text, Iz.EqualTo("2"))
     End Sub
 
     <Test>
@@ -88,6 +212,9 @@ Public Class GCodeTests
         Dim B As Bitmap = CType(V.picView.Image, Bitmap)
         ' The top row burns at full power: pure blue.
         Assert.That(B.GetPixel(2, 0).ToArgb, Iz.EqualTo(Color.FromArgb(255, 0, 0, 255).ToArgb))
+        ' Its bottom row holds the code's Y 0 and its right column X 4.
+        Assert.That(B.Size, Iz.EqualTo(New Size(5, 3)))
+        Assert.That(B.GetPixel(4, 2).A, Iz.GreaterThan(0))
         V.Close()
         Click(F.tsbViewRaster)
         Assert.That(F.picImage.Image.Size, Iz.EqualTo(New Size(4, 2)))
@@ -101,6 +228,12 @@ Public Class GCodeTests
         F.txtSpeedAbs.Text = "2600"
         F.rbSlow.Checked = True
         Assert.That(F.txtSpeedAbs.Text, Iz.EqualTo("2000"))
+        ' The sliders fill their boxes: a share of the highest power, and of the slow speeds' 2000.
+        F.tbPower.Value = 40
+        Run(F.tbPower, "OnScroll", EventArgs.Empty)
+        F.tbSpeed.Value = 25
+        Run(F.tbSpeed, "OnScroll", EventArgs.Empty)
+        Assert.That({F.txtPowerPerc.Text, F.txtPowerAbs.Text, F.txtSpeedPerc.Text, F.txtSpeedAbs.Text}, Iz.EqualTo({"40", "400", "25", "500"}))
         ApplConst.Profiles = New List(Of String) From {"Oak : 900 : 2500 : 3 : 4 : 5 : 6"}
         Click(F.btnProfiles)
         F.btnProfiles.ContextMenuStrip.Items(0).PerformClick()
@@ -136,6 +269,10 @@ Public Class GCodeTests
         Assert.That(A.Power, Iz.EqualTo({300, 800}))
         Assert.That(Field(F, "txtHeight").Text, Iz.EqualTo("20"))
         Assert.That(F.tsbViewGCode.Enabled, Iz.True)
+        ' View Raster shows the picture drawn from the code.
+        Dim Drawn As Image = F.picImage.Image
+        Click(F.tsbViewRaster)
+        Assert.That(F.picImage.Image, Iz.SameAs(Drawn))
     End Sub
 
     <Test>

@@ -32,6 +32,12 @@ Public Class ImageWindowTests
         Return CType(F.picImage.Image, Bitmap)
     End Function
 
+    ''' <summary>Moves a slider as a user does: its value, then its Scroll event.</summary>
+    Private Sub Slide(Name As String, Value As Integer)
+        C(Name).Value = Value
+        Run(C(Name), "OnScroll", EventArgs.Empty)
+    End Sub
+
     <Test>
     Public Sub LoadShowsPictureGreyscaledWithItsSizeInMm()
         Assert.That(Shown().Size, Iz.EqualTo(New Size(20, 10)))
@@ -84,12 +90,16 @@ Public Class ImageWindowTests
     Public Sub InvertThresholdContourAndDither()
         Click(F.tsbInvert)
         Assert.That(Shown().GetPixel(0, 0).R, Iz.EqualTo(255))
+        F.nudMaxSpeed.Value = 1234
         F.txtSoglia.Text = "100"
         Run(F, "txtSoglia_Leave", F.txtSoglia, EventArgs.Empty)
         Assert.That(F.tbSoglia.Value, Iz.EqualTo(100))
+        Assert.That(F.nudMaxSpeed.Value, Iz.EqualTo(1234), "leaving the threshold keeps Max speed")
         Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(0))
         Assert.That(Shown().GetPixel(19, 1).R, Iz.EqualTo(255))
-        Click(F.tsbContour)
+        ' The slider does what the box does: the red pixel (grey 76) goes white at 70.
+        Slide("tbSoglia", 70)
+        Assert.That(F.txtSoglia.Text, Iz.EqualTo("70"))
         Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(255))
         C("cbDirthering").SelectedIndex = 2
         Pump()
@@ -159,10 +169,85 @@ Public Class ImageWindowTests
     End Sub
 
     <Test>
-    Public Sub PictureClickKeepsThePointInMm()
+    Public Sub GammaBrightnessAndContrastAdjustThePictureAndShowTheirValues()
+        Dim Before As Integer = Shown().GetPixel(1, 1).R
+        Slide("tBarBrightness", 50)
+        Assert.That(C("lblBrightness").Text, Iz.EqualTo("50"))
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(Before + 50).Within(2))
+        Slide("tBarContrast", 100)
+        Assert.That(C("lblContrast").Text, Iz.EqualTo("100"))
+        Assert.That(Shown().GetPixel(0, 0).R, Iz.EqualTo(0), "black stays black at a high contrast")
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.LessThan(Before), "a grey below the middle darkens")
+        Slide("tBarContrast", 0)
+        Slide("tBarBrightness", 0)
+        Slide("tBarGamma", 200)
+        Assert.That(C("lblGamma").Text, Iz.EqualTo("2"))
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.Not.EqualTo(Before).Within(5))
+        Assert.That(Shown().GetPixel(19, 1).R, Iz.EqualTo(255))
+        For Each Name As String In {"tBarGamma", "tBarBrightness", "tBarContrast"}
+            Assert.That(C(Name).Bottom, Iz.LessThanOrEqualTo(C("gbImg").Height), Name & " shows")
+        Next
+    End Sub
+
+    <Test>
+    Public Sub ContourLeavesTheOutlineOfADisc()
+        Dim B As New Bitmap(11, 11)
+        Using G As Graphics = Graphics.FromImage(B)
+            G.Clear(Color.White)
+            G.FillEllipse(Brushes.Black, 1, 1, 9, 9)
+        End Using
+        Dim Path As String = IO.Path.Combine(Program.Dir, "disc.png")
+        B.Save(Path, Imaging.ImageFormat.Png)
+        F.LoadFile(Path)
+        Run(F, "txtSoglia_Leave", F.txtSoglia, EventArgs.Empty)
+        Click(F.tsbContour)
+        Assert.That(Shown().GetPixel(5, 5).R, Iz.EqualTo(255), "the inside goes")
+        Assert.That(Shown().GetPixel(5, 1).R, Iz.LessThan(128), "the outline stays")
+        Assert.That(Shown().GetPixel(1, 5).R, Iz.LessThan(128), "the outline stays")
+    End Sub
+
+    <Test>
+    Public Sub ZoomShowsCheckedWhileOnAndEnabled()
+        F.tsbZoom.Enabled = False
+        Assert.That(F.tsbZoom.Checked, Iz.False)
+        F.tsbZoom.Enabled = True
+        Assert.That(F.tsbZoom.Checked, Iz.EqualTo(ApplConst.AutoZoom))
+        Assert.That(F.tsbZoom.Checked, Iz.True)
+    End Sub
+
+    <Test>
+    Public Sub AFileThatIsNoPictureIsReportedAndThePictureStays()
+        Dim Path As String = IO.Path.Combine(Program.Dir, "text.png")
+        IO.File.WriteAllText(Path, "no picture")
+        Dim Reported As Boolean = False
+        OnDialog(Of Form)(Sub(M)
+                              Reported = True
+                              M.Close()
+                          End Sub, "Error")
+        F.LoadFile(Path)
+        Assert.That(Reported, Iz.True)
+        Assert.That(ApplConst.LoadedImage.Size, Iz.EqualTo(New Size(20, 10)))
+        Assert.That(Shown().Size, Iz.EqualTo(New Size(20, 10)))
+    End Sub
+
+    <Test>
+    Public Sub PictureClickKeepsThePointInTheCodesMm()
         Click(F.tsbZoom)
         Run(F, "picImage_MouseDown", F.picImage, New MouseEventArgs(MouseButtons.Left, 1, 4, 2, 0))
         Assert.That(F.txtCoord.Text, Iz.EqualTo("X 0.4 Y 0.8"))
+        ' Set 8 mm wide with an origin at 3, 1, the right edge is at X 11.
+        C("txtWidth").Text = "8"
+        Run(F, "txtWidth_Leave", C("txtWidth"), EventArgs.Empty)
+        ApplConst.OriginX = 3
+        ApplConst.OriginY = 1
+        Run(F, "picImage_MouseDown", F.picImage, New MouseEventArgs(MouseButtons.Left, 1, 20, 10, 0))
+        Assert.That(F.txtCoord.Text, Iz.EqualTo("X 11.0 Y 1.0"))
+        ' The mark stays where the click was.
+        Run(F, "picImage_MouseDown", F.picImage, New MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0))
+        Assert.That(F.txtCoord.Text, Iz.EqualTo("X 7.0 Y 3.0"))
+        Dim Mark As New Bitmap(F.picImage.Width, F.picImage.Height)
+        F.picImage.DrawToBitmap(Mark, New Rectangle(Point.Empty, Mark.Size))
+        Assert.That(Mark.GetPixel(10, 5).ToArgb, Iz.EqualTo(Color.Red.ToArgb))
     End Sub
 
     <Test>

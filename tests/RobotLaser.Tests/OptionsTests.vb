@@ -3,7 +3,7 @@ Public Class OptionsTests
     Inherits ProgramFixture
 
     Public Sub New()
-        MyBase.New("Curves=Soft : 255 : 250 : 240 : 200 : 150 : 100 : 60 : 20 : 0")
+        MyBase.New("Curves=Soft : 255 : 250 : 240 : 200 : 150 : 100 : 60 : 20 : 0", "FirmwareGRBL=False")
     End Sub
 
     ''' <summary>Opens Options from the main window's menu and acts on it until it closes.</summary>
@@ -14,7 +14,11 @@ Public Class OptionsTests
 
     <Test>
     Public Sub ChangesOnEveryPageSurviveOKAndAreReadBack()
+        Dim M106 As Boolean = True
         Options(Sub(O)
+                    Field(O, "rb106_1").Checked = True
+                    M106 = Source.Marlin.M106Std
+                    Field(O, "nudZ0").Value = 2.5D
                     Field(O, "cboBaud").SelectedItem = "9600"
                     Field(O, "udReaderTO").Value = 3.5D
                     Field(O, "txtHeader").Text = "G21" & vbCrLf & "G90" & vbCrLf
@@ -39,6 +43,24 @@ Public Class OptionsTests
         Assert.That(ApplConst.ArcResol, Iz.EqualTo(0.3F))
         Assert.That(ApplConst.OptimizedBorder, Iz.EqualTo(7))
         Assert.That(Source.Marlin.LaserMode, Iz.False)
+        Assert.That(M106, Iz.False, "M106Std follows rb106_1")
+        Assert.That(Source.Marlin.M106Std, Iz.False)
+        Assert.That(Source.Marlin.Z0, Iz.EqualTo(2.5))
+    End Sub
+
+    <Test>
+    Public Sub ColourRowsShowTheirOwnControls()
+        Dim Templates As Boolean = True, Row0 As String = "", Fixed As Boolean = True
+        Options(Sub(O)
+                    Field(O, "tabOptions").SelectedTab = Field(O, "tcColors")
+                    Templates = Field(O, "pbRef").Visible Or Field(O, "txtClrRef").Visible Or Field(O, "nudRef").Visible
+                    Row0 = Field(O, "TxtClr")(0).Text & " " & Field(O, "nudClr")(0).Value
+                    Fixed = Field(O, "nudClr")(0).Visible And Not Field(O, "nudClr")(0).Enabled
+                    O.btnCancel.PerformClick()
+                End Sub)
+        Assert.That(Templates, Iz.False, "the templates stay hidden under row 0")
+        Assert.That(Row0, Iz.EqualTo("r g b 100"))
+        Assert.That(Fixed, Iz.True)
     End Sub
 
     <Test>
@@ -65,6 +87,7 @@ Public Class OptionsTests
                     Pages.AddRange(Tc.TabPages.Cast(Of TabPage).Select(Function(P) P.Name))
                     O.btnCancel.PerformClick()
                 End Sub)
+        Assert.That(ApplConst.FirmwareGRBL, Iz.True, "FirmwareGRBL=False in the file does not pass the licence")
         Assert.That(Shown, Iz.True, "GRBL shows its settings page")
         Assert.That(Pages, Has.No.Member("tcSetup"))
         Assert.That(Pages, Has.Member("tcSerial").And.Member("tcFirmware").And.Member("tcVari"))
@@ -83,7 +106,8 @@ Public Class OptionsTests
         Assert.That(Old.IsDisposed, Iz.True)
         Assert.That(ApplConst.Culture, Iz.EqualTo("it-IT"))
         Assert.That(Threading.Thread.CurrentThread.CurrentUICulture.Name, Iz.EqualTo("it-IT"))
-        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("Ready"))
+        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Does.StartWith("Not connected: "))
+
     End Sub
 
     <Test>

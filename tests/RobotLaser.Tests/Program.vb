@@ -55,13 +55,13 @@ Public Module Program
     End Function
 
     ''' <summary>
-    ''' Acts on the first shown form of type T from a timer, as a user does while it is modal; a
-    ''' failure closes it and is kept in DialogError.
+    ''' Acts on the first shown form of type T (and title Title) from a timer, as a user does while
+    ''' it is modal; a failure closes it and is kept in DialogError.
     ''' </summary>
-    Public Sub OnDialog(Of T As Form)(Act As Action(Of T))
+    Public Sub OnDialog(Of T As Form)(Act As Action(Of T), Optional Title As String = Nothing)
         Dim Tm As New Timer With {.Interval = 100}
         AddHandler Tm.Tick, Sub()
-                                Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(X) X.Visible)
+                                Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(X) X.Visible AndAlso (Title Is Nothing OrElse X.Text = Title))
                                 If F Is Nothing Then Return
                                 Tm.Stop()
                                 Try

@@ -6,7 +6,9 @@ Public Class StartTests
         WriteCfg(Nothing)
         Dim Main = Start("en-US")
         Assert.That(Main.Visible, Iz.True)
-        Assert.That(Main.stbPanelInfo.Text, Iz.EqualTo("Ready"))
+        ' The default port, COM1, is not there: the status bar says why.
+        Assert.That(Grbl.LastError, Iz.Not.Empty)
+        Assert.That(Main.stbPanelInfo.Text, Iz.EqualTo("Not connected: " & Grbl.LastError))
         Assert.That(Main.stbPanelVersion.Text, Iz.EqualTo("Ver. 1.0.0.0"))
         Assert.That(Threading.Thread.CurrentThread.CurrentUICulture.Name, Iz.EqualTo("en-US"))
         Assert.That(Main.FImage.Visible, Iz.True)
@@ -18,8 +20,9 @@ Public Class StartTests
     Public Sub SavedLanguageGoesStraightToMainWindow()
         WriteCfg("Culture=it-IT")
         Dim Main = Start()
-        Assert.That(Main.stbPanelInfo.Text, Iz.EqualTo("Ready"))
+        Assert.That(Main.Visible, Iz.True)
         Assert.That(ApplConst.Culture, Iz.EqualTo("it-IT"))
+
         Main.Close()
     End Sub
 
