@@ -40,8 +40,9 @@ Partial Public Class frmImage
     ''' is no picture is reported, and the program goes on with what it had.
     ''' </summary>
     Friend Sub LoadFile(FileName As String)
+        Dim Kind As String = IO.Path.GetExtension(FileName).TrimStart("."c).ToUpper
         Dim Picture As Bitmap = Nothing
-        If IO.Path.GetExtension(FileName).ToUpper <> ".DXF" Then
+        If Kind <> "DXF" Then
             Try
                 Using Img As Image = Image.FromFile(FileName)
                     Picture = New Bitmap(Img)
@@ -52,8 +53,9 @@ Partial Public Class frmImage
             End Try
         End If
         ImgFileName = FileName
-        lblFileType.Text = IO.Path.GetExtension(FileName).TrimStart("."c).ToUpper
-        DXFMode = lblFileType.Text = "DXF"
+        lblFileType.Text = Kind
+        DXFMode = Kind = "DXF"
+
         ' A drawing is traced through its geometry (NC2CL_NQE); a picture by a raster mode.
         If DXFMode Then
             ApplConst.TraceMode = TraceType.NC2CL_NQE
