@@ -48,7 +48,8 @@ Public Class DeviceTests
 
     <SetUp>
     Public Sub Open()
-        ' The stand-in is left unlocked whatever an earlier test did.
+        ' The stand-in is left unlocked whatever an earlier test did (whose own $X may still be listed).
+        SyncLock Received : Received.Clear() : End SyncLock
         Grbl.Send("$X")
         WaitFor(Function() Got.Contains("$X"))
         SyncLock Received : Received.Clear() : End SyncLock
