@@ -92,8 +92,6 @@ Public Module ApplConst
     Public Histeresis As Single
     Public ArcResol As Single
     Public ArcApprox As Boolean
-    ''' <summary>avrdude's programmer for flashing: "arduino" for a board's boot loader, "dryrun" where none answers.</summary>
-    Public FlashProgrammer As String
 
     Private Cfg As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
 
@@ -183,7 +181,6 @@ Public Module ApplConst
         Histeresis = GetN("Histeresis", 8)
         ArcResol = GetN("ArcResol", 0.5)
         ArcApprox = GetB("ArcApprox", True)
-        FlashProgrammer = GetS("FlashProgrammer", "arduino")
         Grbl.GrblDynamicPower = GetB("GrblDynamicPower", True)
         Source.Marlin.LaserMode = GetB("LaserMode", True)
         Source.Marlin.M106Std = GetB("M106Std", True)
@@ -233,7 +230,6 @@ Public Module ApplConst
         Put(Out, "Histeresis", Histeresis)
         Put(Out, "ArcResol", ArcResol)
         Put(Out, "ArcApprox", ArcApprox)
-        Put(Out, "FlashProgrammer", FlashProgrammer)
         Put(Out, "GrblDynamicPower", Grbl.GrblDynamicPower)
         Put(Out, "LaserMode", Source.Marlin.LaserMode)
         Put(Out, "M106Std", Source.Marlin.M106Std)

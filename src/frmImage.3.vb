@@ -249,6 +249,8 @@ Partial Public Class frmImage
         OldS = 0
 
         Using MyGraph As Graphics = Graphics.FromImage(bmp)
+            ' The area's corner is the bitmap's bottom left, so that an origin keeps the code on it.
+            MyGraph.TranslateTransform(-myA.Area.X / Resolution, myA.Area.Y / Resolution)
             pb.Value = 0
 
             For Each Item As String In GCode

@@ -634,7 +634,8 @@ Partial Public Class frmImage
         newX = Round(xSize / Resol)
         newY = Round(ySize / Resol)
 
-        imgResize = New Bitmap(input, New Size(newX, newY))
+        ' At least a pixel each way: the code of a one-row picture is 0 high.
+        imgResize = New Bitmap(input, New Size(Max(1, newX), Max(1, newY)))
         ApplConst.F_Main.Info("Done")
     End Function
 

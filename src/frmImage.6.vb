@@ -143,18 +143,20 @@ Partial Public Class frmImage
         CurrRot = CType((CurrRot + Turn) Mod 360, Rotations)
         If DXFMode Then
             ModifyDXF(CurrRot, CurrFlip)
-            ShowDXFSize()
         ElseIf ApplConst.adjustedImage IsNot Nothing Then
             Dim T As RotateFlipType = If(sender Is tsbRotRight, RotateFlipType.Rotate90FlipNone, RotateFlipType.Rotate270FlipNone)
             ApplConst.originalImage = Turned(ApplConst.originalImage, T)
             ApplConst.adjustedImage = Turned(ApplConst.adjustedImage, T)
+            userAdjust()
+        End If
+        If DXFMode OrElse ApplConst.adjustedImage IsNot Nothing Then
+            ' A turn swaps the size set; a drawing keeps its scale.
             Ratio = 1 / Ratio
             Dim W As String = txtWidth.Text
             txtWidth.Text = txtHeight.Text
             txtHeight.Text = W
             DimRefresh()
             SetOrigin(-1)
-            userAdjust()
             InvalidateGCode()
         End If
         UpdateModInfo()
@@ -191,7 +193,7 @@ Partial Public Class frmImage
         tbSoglia.Value = Math.Max(tbSoglia.Minimum, Math.Min(tbSoglia.Maximum, CInt(Val(txtSoglia.Text))))
         txtSoglia.Text = tbSoglia.Value.ToString
         If ApplConst.originalImage Is Nothing Then Exit Sub
-        Dim A As New ImgArray(New Bitmap(ApplConst.originalImage))
+        Dim A As New ImgArray(Adjusted())
         A.Discretize(CByte(tbSoglia.Value))
         ShowAdjusted(A.Release())
     End Sub
@@ -202,16 +204,21 @@ Partial Public Class frmImage
         txtSoglia_Leave(sender, e)
     End Sub
 
+    ''' <summary>The original with the gamma (in hundredths), brightness and contrast of the sliders.</summary>
+    Private Function Adjusted() As Bitmap
+        Return imgAdjust(ApplConst.originalImage, CSng(tBarGamma.Value / 100), tBarBrightness.Value, tBarContrast.Value)
+    End Function
+
     ''' <summary>
-    ''' The gamma (in hundredths), brightness and contrast sliders: the adjusted picture is built
-    ''' anew from the original with all three, and each label shows its value.
+    ''' The gamma, brightness and contrast sliders: the adjusted picture is built anew from the
+    ''' original with all three, and each label shows its value.
     ''' </summary>
     Private Sub tBarAdjust_Scroll(sender As Object, e As EventArgs) Handles tBarGamma.Scroll, tBarBrightness.Scroll, tBarContrast.Scroll
         lblGamma.Text = (tBarGamma.Value / 100).ToString
         lblBrightness.Text = tBarBrightness.Value.ToString
         lblContrast.Text = tBarContrast.Value.ToString
         If ApplConst.originalImage Is Nothing Then Exit Sub
-        ShowAdjusted(imgAdjust(ApplConst.originalImage, CSng(tBarGamma.Value / 100), tBarBrightness.Value, tBarContrast.Value))
+        ShowAdjusted(Adjusted())
     End Sub
 
     ''' <summary>
@@ -237,18 +244,22 @@ Partial Public Class frmImage
         ShowAdjusted(A.Release())
     End Sub
 
-    ''' <summary>0 dithers to the eight colours, 1 is none, 2 to black and white, 3 to four greys.</summary>
+    ''' <summary>
+    ''' Dithers the picture that the sliders set: 0 to the eight colours, 1 is none, 2 to black and
+    ''' white, 3 to four greys.
+    ''' </summary>
     Private Sub cbDirthering_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbDirthering.SelectedIndexChanged
         If ApplConst.originalImage Is Nothing Then Exit Sub
+        Dim Img As Bitmap = Adjusted()
         Select Case cbDirthering.SelectedIndex
             Case 0
-                ShowAdjusted(imgDirther(ApplConst.originalImage))
+                ShowAdjusted(imgDirther(Img))
             Case 1
-                ShowAdjusted(New Bitmap(ApplConst.originalImage))
+                ShowAdjusted(Img)
             Case 2
-                ShowAdjusted(FloydSteinbergDither.Process(ApplConst.originalImage, New Color() {Color.Black, Color.White}))
+                ShowAdjusted(FloydSteinbergDither.Process(Img, New Color() {Color.Black, Color.White}))
             Case 3
-                ShowAdjusted(FloydSteinbergDither.Process(ApplConst.originalImage, New Color() {Color.Black, Color.FromArgb(85, 85, 85), Color.FromArgb(170, 170, 170), Color.White}))
+                ShowAdjusted(FloydSteinbergDither.Process(Img, New Color() {Color.Black, Color.FromArgb(85, 85, 85), Color.FromArgb(170, 170, 170), Color.White}))
         End Select
     End Sub
 #End Region

@@ -60,14 +60,15 @@ Public Class frmMain
         FImage.Show()
     End Sub
 
-    ''' <summary>Hands the connection state on to the image window.</summary>
+    ''' <summary>Hands the connection state on to the image window and shows it in the status bar.</summary>
     Public Sub Conn(ByVal Ok As Boolean)
         If FImage IsNot Nothing Then FImage.Conn(Ok)
+        Info(If(Ok, "Connected", "Not connected: " & Grbl.LastError))
     End Sub
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Form(0)
-        If Grbl.Connect() = "" Then Info("Not connected: " & Grbl.LastError)
+        Grbl.Connect()
     End Sub
 
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

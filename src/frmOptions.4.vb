@@ -114,10 +114,10 @@ Partial Public Class frmOptions
         End Using
     End Sub
 
-    ''' <summary>avrdude's arguments: the board's part and baud rate, the configured port and programmer.</summary>
+    ''' <summary>avrdude's arguments: the board's part and baud rate, its boot loader's programmer and the configured port.</summary>
     Friend Function FlashArguments() As String
         Dim Board As CustomData = DirectCast(cbDevice.SelectedItem, CustomData)
-        Return String.Format("-p {0} -c {1} -P {2} -b {3} -D -U flash:w:""{4}"":i", Board.ItemData, FlashProgrammer, SerialPortCfg.Split(","c)(0), Board.Value, txtFirmware.Text)
+        Return String.Format("-p {0} -c arduino -P {1} -b {2} -D -U flash:w:""{3}"":i", Board.ItemData, SerialPortCfg.Split(","c)(0), Board.Value, txtFirmware.Text)
     End Function
 
     ''' <summary>Runs avrdude on the configured port, closed meanwhile, and shows its output.</summary>

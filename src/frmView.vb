@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Previews the program lines in Code on a bitmap scaled down by ApplConst.Resolution, with Y
-''' flipped so it grows upward.
+''' flipped so it grows upward and the corner of the code's area at the bottom left.
 ''' </summary>
 Public Class frmView
     Public Code As List(Of String)
@@ -14,6 +14,7 @@ Public Class frmView
     ''' Largest S value in Code, found in Load; used as the divisor for the blue intensity.
     ''' </summary>
     Private PwrMax As Integer = -1
+    Private Area As RectangleF
 
     Private Sub SetPenWidth(ByVal w As Single)
         drawWidth = w
@@ -26,15 +27,16 @@ Public Class frmView
     End Sub
 
     Private Sub DrawGCode()
-        Dim X As Single = 0, Y As Single = 0
+        Dim X As Single = Area.X, Y As Single = Area.Y
         Dim Z As Integer = 0
-        Dim X1 As Single = 0, Y1 As Single = 0
+        Dim X1 As Single = Area.X, Y1 As Single = Area.Y
         Dim Z1 As Integer = 0
         Dim j As Integer = 0, i As Integer = 0
         ' Hidden unless animating, so the picture is not repainted while the path is built; shown
         ' again at the end.
         picView.Visible = chkAnim.Checked
         Using G As Graphics = Graphics.FromImage(Bmp)
+            G.TranslateTransform(-Area.X / ApplConst.Resolution, Area.Y / ApplConst.Resolution)
             pbV.Value = 0
             For Each line As String In Code
                 Try
@@ -123,6 +125,7 @@ Public Class frmView
         P = New Pen(drawColor, drawWidth)
 
 
+        Area = FindDrawArea(Code).Area
         'Ricerca Potenza Nominale Laser
         For Each L As String In Code
             Dim i As Integer = 0, j As Integer = 0

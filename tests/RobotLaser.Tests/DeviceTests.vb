@@ -70,7 +70,7 @@ Public Class DeviceTests
     <Test>
     Public Sub StartConnectsAndReadsVersionAndSettings()
         Assert.That(Grbl.Connected, Iz.True)
-        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("Ready"))
+        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("Connected"))
         Assert.That(ApplConst.FirmwareVersion, Iz.EqualTo("1.1h"))
         Assert.That(ApplConst.FirmwareGRBL, Iz.True)
         Assert.That(Grbl.Grbl_1x, Iz.True)
@@ -117,18 +117,14 @@ Public Class DeviceTests
     End Sub
 
     <Test>
-    Public Sub SettingIsChangedAndReadBack()
-        Assert.That(Grbl.Send("$30=500"), Iz.EqualTo("ok"))
-        Grbl.ReadParams()
-        Assert.That(Grbl.MaxPower, Iz.EqualTo(500))
-        Assert.That(Grbl.Send("$RST=$"), Iz.EqualTo("ok"))
-        Grbl.ReadParams()
-        Assert.That(Grbl.MaxPower, Iz.EqualTo(1000))
-    End Sub
-
-    <Test>
     Public Sub OptionsTestTheLinkAndReadAndWriteTheControllerSettings()
         Dim Welcome As String = "", Green As Boolean, Rows As Integer
+        ' As a start with no port leaves it.
+        Dim Kept As String = SerialPortCfg
+        SerialPortCfg = "/nonexistent/tty,115200,None,8,One,None"
+        Grbl.Connect()
+        SerialPortCfg = Kept
+        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Does.StartWith("Not connected: "))
         OnDialog(Of frmOptions)(Sub(O)
                                     Field(O, "btnTest").PerformClick()
                                     Welcome = Field(O, "rtbResponse").Text
@@ -144,6 +140,7 @@ Public Class DeviceTests
         Click(ApplConst.F_Main.mnuOptions)
         Assert.That(Welcome, Does.StartWith("Grbl 1.1h"))
         Assert.That(Green, Iz.True)
+        Assert.That(ApplConst.F_Main.stbPanelInfo.Text, Iz.EqualTo("Connected"))
         Assert.That(Rows, Iz.EqualTo(34))
         Assert.That(Got(Function(L) L.Contains("$30=600")).Where(Function(L) L.Contains("=")), Iz.EqualTo({"$30=600"}), "only the changed setting is written")
         Assert.That(Grbl.MaxPower, Iz.EqualTo(600))

@@ -55,14 +55,18 @@ Public Class DxfTests
     End Sub
 
     <Test>
-    Public Sub RotateLeftTurnsTheDrawingAndItsExtents()
+    Public Sub RotateLeftTurnsTheDrawingItsExtentsAndTheSizeSet()
+        Field(F, "txtWidth").Text = "46"
+        Run(F, "txtWidth_Leave", Field(F, "txtWidth"), EventArgs.Empty)
         Click(F.tsbRotLeft)
         ' (10, 5) turned a quarter counter-clockwise is (-5, 10).
         Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(-50000))
         Assert.That(DXF_Lib.LineArray(0).Y1, Iz.EqualTo(100000))
         Assert.That({DXF_Lib.MinX, DXF_Lib.MaxX, DXF_Lib.MinY, DXF_Lib.MaxY}, Iz.EqualTo({-340000, 0, 0, 230000}))
         Assert.That(DXF_Lib.ArcArray(0).A1, Iz.EqualTo(Math.PI / 2).Within(0.0001))
-        Assert.That(Field(F, "txtWidth").Text, Iz.EqualTo("34"))
+        Assert.That({Field(F, "txtWidth").Text, Field(F, "txtHeight").Text}, Iz.EqualTo({"68", "46"}))
+        Click(F.tsbGenerate)
+        Assert.That(FindDrawArea(CType(Field(F, "GCode"), List(Of String))).Area.Size, Iz.EqualTo(New SizeF(68, 46)))
         Click(F.tsbRotRight)
         Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(100000))
     End Sub

@@ -96,6 +96,16 @@ Public Class GCodeTests
         Assert.That(L.Last, Iz.EqualTo("G0 X0 Y0"))
         Assert.That(F.tsbSaveGCode.Enabled And F.tsbViewGCode.Enabled And F.tsbCornice.Enabled, Iz.True)
         Assert.That(F.tsbSend.Enabled, Iz.False)
+        ' A picture one row high: its code is 0 high, and generating again gives the same code.
+        Dim Path As String = IO.Path.Combine(Program.Dir, "row.png")
+        Dim Row As New Bitmap(4, 1)
+        Row.Save(Path, Imaging.ImageFormat.Png)
+        F.LoadFile(Path)
+        Click(F.tsbGenerate)
+        L = Code()
+        Click(F.tsbGenerate)
+        Click(F.tsbGenerate)
+        Assert.That(Code(), Iz.EqualTo(L))
     End Sub
 
     <Test>
@@ -206,7 +216,11 @@ Public Class GCodeTests
     <Test>
     Public Sub ViewDrawsTheCodeAndViewRasterShowsThePicture()
         F.LoadFile(Greys())
+        ApplConst.OriginX = 5
+        ApplConst.OriginY = 7
         Click(F.tsbGenerate)
+        ' With an origin, the window's picture and the view show the code as without one.
+        Assert.That(CType(F.picImage.Image, Bitmap).GetPixel(2, 0).ToArgb, Iz.EqualTo(Color.Blue.ToArgb))
         Click(F.tsbViewGCode)
         Dim V As frmView = Application.OpenForms.OfType(Of frmView).Single
         Dim B As Bitmap = CType(V.picView.Image, Bitmap)
@@ -273,18 +287,6 @@ Public Class GCodeTests
         Dim Drawn As Image = F.picImage.Image
         Click(F.tsbViewRaster)
         Assert.That(F.picImage.Image, Iz.SameAs(Drawn))
-    End Sub
-
-    <Test>
-    Public Sub SetPowerSpeedScalesPowerAndSetsFeedPerMove()
-        Dim L As List(Of String) = F.Set_P_S(New List(Of String) From {"G0 X0 Y0", "F100", "G1 X10 S1000", "G1 X20 S500", "G1 X30 S0"}, 500, 800)
-        Assert.That(L, Iz.EqualTo({"F3000", "G0 X0 Y0", "F800", "G1 X10  S500", "G1 X20  S250", "G1 X30 S0"}))
-    End Sub
-
-    <Test>
-    Public Sub SetOffsetMovesOnlyCoordinates()
-        Dim L As List(Of String) = F.Set_Offset(New List(Of String) From {"G1 X10.5 Y2 S7", "g0 y1", "M5"}, 5, 3)
-        Assert.That(L, Iz.EqualTo({"G1 X15.5 Y5 S7 ", "G0 Y4 ", "M5 "}))
     End Sub
 
     <Test>

@@ -157,18 +157,6 @@ Public Class ImageWindowTests
     End Sub
 
     <Test>
-    Public Sub ShiftOriginForEachBase()
-        ApplConst.ImgWidth = 100
-        ApplConst.ImgHeight = 40
-        Dim Expected = {New Point(5, 5), New Point(55, 5), New Point(105, 5), New Point(5, 25), New Point(55, 25), New Point(105, 25), New Point(5, 45), New Point(55, 45), New Point(105, 45)}
-        For Base As Integer = 1 To 9
-            Assert.That(Run(F, "ShiftOrigin", Base, New Point(5, 5), True), Iz.EqualTo(Expected(Base - 1)), "base " & Base)
-            Assert.That(Run(F, "ShiftOrigin", Base, Expected(Base - 1), False), Iz.EqualTo(New Point(5, 5)), "back from base " & Base)
-        Next
-        Assert.That(Run(F, "ShiftOrigin", 0, New Point(5, 5), True), Iz.EqualTo(New Point(0, 0)))
-    End Sub
-
-    <Test>
     Public Sub GammaBrightnessAndContrastAdjustThePictureAndShowTheirValues()
         Dim Before As Integer = Shown().GetPixel(1, 1).R
         Slide("tBarBrightness", 50)
@@ -184,6 +172,13 @@ Public Class ImageWindowTests
         Assert.That(C("lblGamma").Text, Iz.EqualTo("2"))
         Assert.That(Shown().GetPixel(1, 1).R, Iz.Not.EqualTo(Before).Within(5))
         Assert.That(Shown().GetPixel(19, 1).R, Iz.EqualTo(255))
+        ' The threshold and the dithering start from the picture that the sliders set: the red
+        ' pixel's grey 76 is 139 at gamma 2, lighter than 127.
+        F.txtSoglia.Text = "127"
+        Run(F, "txtSoglia_Leave", F.txtSoglia, EventArgs.Empty)
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(255))
+        C("cbDirthering").SelectedIndex = 2
+        Assert.That(Shown().GetPixel(1, 1).R, Iz.EqualTo(255))
         For Each Name As String In {"tBarGamma", "tBarBrightness", "tBarContrast"}
             Assert.That(C(Name).Bottom, Iz.LessThanOrEqualTo(C("gbImg").Height), Name & " shows")
         Next

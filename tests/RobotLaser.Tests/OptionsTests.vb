@@ -135,7 +135,6 @@ Public Class OptionsTests
 
     <Test>
     Public Sub FlashRunsAvrdudeForTheChosenBoard()
-        ApplConst.FlashProgrammer = "arduino"
         SerialPortCfg = "/nonexistent/ttyFlash,115200,None,8,One,None"
         Dim Args As String = "", Output As String = ""
         Options(Sub(O)
