@@ -20,6 +20,7 @@ Public Enum Direction
     SxLoDxHi
     SxHiDxLo
     DxHiSxLo
+    DxLoSxHi
 End Enum
 
 Public Module Appl_Sub

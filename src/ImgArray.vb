@@ -44,10 +44,11 @@ Public Class ImgArray
             If _Array Is Nothing Then Return Color.Black
             If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return Color.White
 
-            ' Offset of the pixel's first byte, with rows taken as Width * Depth bytes. Example:
-            ' width 100, depth 4, row 2, col 3 gives 812.
-            p = (Row * _Width + Col) * _Depth
-            C = Color.FromArgb(_Array(p), _Array(p + 1), _Array(p + 2), _Array(p + 3))
+            ' Offset of the pixel's first byte, each row Stride bytes long. Example: stride 400,
+            ' depth 4, row 2, col 3 gives 812. The bytes are blue, green, red and, at 32 bits,
+            ' alpha.
+            p = Row * _bmpData.Stride + Col * _Depth
+            C = Color.FromArgb(If(_Depth = 4, _Array(p + 3), CByte(255)), _Array(p + 2), _Array(p + 1), _Array(p))
             Return C
         End Get
         Set(value As Color)
@@ -55,8 +56,12 @@ Public Class ImgArray
             Dim C As Long
             If _Array Is Nothing Then Return
             If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return
-            p = (Row * _Width + Col) * _Depth
+            p = Row * _bmpData.Stride + Col * _Depth
             C = value.ToArgb
+            _Array(p) = CByte(C And 255)
+            _Array(p + 1) = CByte((C >> 8) And 255)
+            _Array(p + 2) = CByte((C >> 16) And 255)
+            If _Depth = 4 Then _Array(p + 3) = CByte((C >> 24) And 255)
         End Set
     End Property
 
@@ -72,9 +77,9 @@ Public Class ImgArray
             Dim n As Byte
             If _Array Is Nothing Then Return 0
             If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return 255
-            If (Channel & 15) = 0 Then Return 0
+            If (Channel And 15) = 0 Then Return 0
 
-            p = (Row * _Width + Col) * _Depth
+            p = Row * _bmpData.Stride + Col * _Depth
             i = CInt(IIf((Channel And ColorChannel.Blue) = ColorChannel.Blue, _Array(p), 0))
             i += IIf((Channel And ColorChannel.Green) = ColorChannel.Green, _Array(p + 1), 0)
             i += IIf((Channel And ColorChannel.Red) = ColorChannel.Red, _Array(p + 2), 0)
@@ -89,14 +94,14 @@ Public Class ImgArray
             Dim p As Long
             If _Array Is Nothing Then Return
             If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return
-            If (Channel & 15) = 0 Then Return
-            p = (Row * _Width + Col) * _Depth
-            ' Unselected channels are set to 0 and alpha to 255; writes outside the image are
-            ' ignored.
+            If (Channel And 15) = 0 Then Return
+            p = Row * _bmpData.Stride + Col * _Depth
+            ' Unselected channels are set to 0 and alpha, at 32 bits, to 255; writes outside the
+            ' image are ignored.
             _Array(p) = CByte(IIf((Channel And ColorChannel.Blue) = ColorChannel.Blue, Grey, 0))
             _Array(p + 1) = CByte(IIf((Channel And ColorChannel.Green) = ColorChannel.Green, Grey, 0))
             _Array(p + 2) = CByte(IIf((Channel And ColorChannel.Red) = ColorChannel.Red, Grey, 0))
-            _Array(p + 3) = 255
+            If _Depth = 4 Then _Array(p + 3) = 255
         End Set
     End Property
 
@@ -156,8 +161,9 @@ Public Class ImgArray
         _ptr = _bmpData.Scan0
         _Nbytes = Math.Abs(_bmpData.Stride) * _Img.Height
         ReDim _Array(_Nbytes - 1)
-        ' Example: 100 pixels wide at 32 bits per pixel gives stride 400 and _Depth 4.
-        _Depth = CInt(_bmpData.Stride / _Img.Width)
+        ' Bytes a pixel: 4 at 32 bits, 3 at 24. Rows are padded to whole 4-byte words, so the
+        ' stride may hold more than Width * _Depth bytes.
+        _Depth = Image.GetPixelFormatSize(_Img.PixelFormat) \ 8
 
         Runtime.InteropServices.Marshal.Copy(_ptr, _Array, 0, _Nbytes)
     End Sub

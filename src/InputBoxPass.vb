@@ -136,6 +136,8 @@ Public Module InputBoxPass
         ' ---------------------------------------------
         Dim _Input As frmInputBoxPass
         _Input = New frmInputBoxPass(Prompt, Title, DefaultResponse, XPos, YPos, PassChar)
+        ' A dialog closed by its window's button hands back nothing, as Cancel does.
+        _Response = ""
         _Input.ShowDialog()
 
         ' ---------------------------------------------' 

@@ -72,9 +72,11 @@ Partial Public Class frmImage
 
         lblProfilo.Text = _Nome
         txtPowerAbs.Text = _Power.ToString
-        ' Speeds above 2000 select rbFast. This line only ever sets it; it never clears it.
+        ' Speeds above 2000 select rbFast, the others rbSlow.
         If _Speed > 2000 Then
             rbFast.Checked = True
+        Else
+            rbSlow.Checked = True
         End If
         txtSpeedAbs.Text = _Speed.ToString
         ' Setting Value outside Minimum..Maximum throws, so incoming values are clamped into the
@@ -298,8 +300,10 @@ Partial Public Class frmImage
                     DXF_Lib.VertexArray(St).x = Modified.X
                     DXF_Lib.VertexArray(St).y = Modified.Y
                     'Check Helix Direction: Right--> CW
+                    ' One mirror turns the bulge's direction; both axes together are a half turn,
+                    ' which keeps it.
                     If DXF_Lib.VertexArray(St).B <> 0 Then
-                        If NewFlip <> FlipMode.None Then DXF_Lib.VertexArray(St).B *= -1
+                        If NewFlip = FlipMode.Vert Or NewFlip = FlipMode.Horiz Then DXF_Lib.VertexArray(St).B *= -1
                     End If
                 Next
             End If

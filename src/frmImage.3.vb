@@ -291,10 +291,10 @@ Partial Public Class frmImage
                     Start = InStr(Item.ToUpper, "X", CompareMethod.Binary)
 
                     If Start > 0 Then
-                        ' Only digits and "." are collected, so a sign ends the number and Val of
-                        ' an empty string gives 0. A line without X keeps the previous X.
+                        ' Digits, "." and a minus sign are collected. A line without X keeps the
+                        ' previous X.
                         For Index = Start To Item.Length - 1
-                            If IsNumeric(Item.Substring(Index, 1)) OrElse Item.Substring(Index, 1) = "." Then
+                            If IsNumeric(Item.Substring(Index, 1)) OrElse Item.Substring(Index, 1) = "." OrElse Item.Substring(Index, 1) = "-" Then
                                 ' Keep going !
                             Else
                                 Exit For ' Stop !
@@ -309,7 +309,7 @@ Partial Public Class frmImage
 
                     If Start > 0 Then
                         For Index = Start To Item.Length - 1
-                            If IsNumeric(Item.Substring(Index, 1)) OrElse Item.Substring(Index, 1) = "." Then
+                            If IsNumeric(Item.Substring(Index, 1)) OrElse Item.Substring(Index, 1) = "." OrElse Item.Substring(Index, 1) = "-" Then
                                 ' Keep going !
                             Else
                                 Exit For ' Stop !
@@ -340,6 +340,8 @@ Partial Public Class frmImage
 
         picImage.Refresh()
         picImage.Visible = True
+        Pen.Dispose()
+        B.Dispose()
         Return myA
     End Function
     Private Sub SetOrigin(Optional ByVal OBase As Integer = -1)
@@ -508,7 +510,7 @@ Partial Public Class frmImage
                     ElseIf LastY < CurrentY And LastX < CurrentX Then
                         CurDirection = Direction.SxLoDxHi
                     ElseIf LastY < CurrentY And LastX > CurrentX Then
-                        CurDirection = Direction.SxHiDxLo
+                        CurDirection = Direction.DxLoSxHi
                     ElseIf LastY > CurrentY And LastX < CurrentX Then
                         CurDirection = Direction.SxHiDxLo
                     ElseIf LastY > CurrentY And LastX > CurrentX Then

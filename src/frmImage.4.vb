@@ -362,7 +362,7 @@ Partial Public Class frmImage
                 If X > 0 Then
                     ' X and Y are reused here as scan indices, not coordinates.
                     Y = X
-                    Do While (IsNumeric(line.Substring(Y, 1)) Or line.Substring(Y, 1) = ".")
+                    Do While (IsNumeric(line.Substring(Y, 1)) Or line.Substring(Y, 1) = "." Or line.Substring(Y, 1) = "-")
                         Y = Y + 1
                     Loop
                     oldX = line.Substring(X, Y - X)
@@ -372,7 +372,7 @@ Partial Public Class frmImage
 
                 If Y > 0 Then
                     X = Y
-                    Do While (IsNumeric(line.Substring(X, 1)) Or line.Substring(X, 1) = ".")
+                    Do While (IsNumeric(line.Substring(X, 1)) Or line.Substring(X, 1) = "." Or line.Substring(X, 1) = "-")
                         X = X + 1
                     Loop
                     oldY = line.Substring(Y, X - Y)
@@ -412,6 +412,7 @@ Partial Public Class frmImage
 
                 imgDirther = FloydSteinbergDither.Process(newImage, ditherCol.ToArray())
             End Using
+            tehImage.Dispose()
 
         End Using
         ApplConst.F_Main.Info("END Dirtering...")
@@ -423,7 +424,7 @@ Partial Public Class frmImage
         ' message and is refused.
         If ch <> "."c And _
            ch <> "0"c And ch <> "1"c And ch <> "2"c And ch <> "3"c And ch <> "4"c And ch <> "5"c And ch <> "6"c And ch <> "7"c And _
-           ch <> "8"c And ch <> "9"c And Convert.ToByte(ch) <> 8 And Convert.ToByte(ch) <> 13 Then
+           ch <> "8"c And ch <> "9"c And AscW(ch) <> 8 And AscW(ch) <> 13 Then
             MessageBox.Show("Caratteri permessi: '0'-'9' e '.' come separatore decimale", "Valore non valido", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If
@@ -622,6 +623,7 @@ Partial Public Class frmImage
         ' Bicubic interpolation keeps grey gradients smooth when the picture is scaled.
         g.InterpolationMode = InterpolationMode.HighQualityBicubic
         g.DrawImage(img, 0, 0, width, height)
+        g.Dispose()
 
         Return newBitmap
     End Function

@@ -60,8 +60,13 @@ Public Class frmPwrCurves
 
   Private Sub ddgvCurve_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCurve.RowEnter
     'Prendo la selezionata
-    ' Under Mono the row is entered while Rows.Add is still filling it, before its last value.
-    If e.RowIndex < dgvCurve.Rows.Count - 1 AndAlso dgvCurve.Item(9, e.RowIndex).Value IsNot Nothing Then
+    ' Only a whole row is taken: a name and nine numbers. Under Mono the row is entered while
+    ' Rows.Add is still filling it, before its last value.
+    Dim Whole As Boolean = e.RowIndex < dgvCurve.Rows.Count - 1 AndAlso dgvCurve.Item(0, e.RowIndex).Value IsNot Nothing
+    For ii = 1 To 9
+      Whole = Whole AndAlso IsNumeric(dgvCurve.Item(ii, e.RowIndex).Value)
+    Next
+    If Whole Then
       Name = dgvCurve.Item(0, e.RowIndex).Value.ToString
       For ii = 1 To 9
         Map(ii - 1) = CInt(dgvCurve.Item(ii, e.RowIndex).Value.ToString)

@@ -14,7 +14,9 @@ Public Class frmStart
         ' Passes True when "-DEF" appears anywhere in the command line, in any case.
         ReadCfg(InStr(Command.ToUpper, "-DEF") > 0)
 
-        For Each s In System.IO.Directory.GetDirectories("./")
+        ' The language folders stand beside the program, whatever folder it was started in.
+        For Each s In System.IO.Directory.GetDirectories(My.Application.Info.DirectoryPath)
+            s = "./" & System.IO.Path.GetFileName(s)
             ' The Tag becomes the folder name without "./", for example "./it-IT" gives "it-IT",
             ' and is later passed to CultureInfo. If several folders share a prefix, the last one
             ' found wins.

@@ -71,7 +71,7 @@ Public Class frmView
                             j = InStr(line.ToUpper, "X")
                             If j > 0 Then
                                 i = j
-                                While IsNumeric(line.Substring(i, 1)) Or line.Substring(i, 1) = "."
+                                While IsNumeric(line.Substring(i, 1)) Or line.Substring(i, 1) = "." Or line.Substring(i, 1) = "-"
                                     i += 1
                                 End While
                                 X1 = Val(line.Substring(j, i - j))
@@ -81,7 +81,7 @@ Public Class frmView
                             j = InStr(line.ToUpper, "Y")
                             If j > 0 Then
                                 i = j
-                                While IsNumeric(line.Substring(i, 1)) Or line.Substring(i, 1) = "."
+                                While IsNumeric(line.Substring(i, 1)) Or line.Substring(i, 1) = "." Or line.Substring(i, 1) = "-"
                                     i += 1
                                 End While
                                 Y1 = Val(line.Substring(j, i - j))
@@ -154,7 +154,8 @@ Public Class frmView
     End Sub
 
     Private Sub btnRedraw_Click(sender As Object, e As EventArgs) Handles btnRedraw.Click
-        ' A new bitmap clears the previous path before drawing again.
+        ' A new bitmap clears the previous path before drawing again; the old one is let go.
+        Bmp.Dispose()
         Bmp = New Bitmap(CInt(ApplConst.ImgWidth / ApplConst.Resolution) + 1, CInt(ApplConst.ImgHeight / ApplConst.Resolution) + 1)
         picView.Image = Bmp
         picView.SizeMode = PictureBoxSizeMode.Zoom

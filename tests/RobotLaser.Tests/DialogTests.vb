@@ -47,6 +47,9 @@ Public Class DialogTests
                                          P.OK_Button.PerformClick()
                                      End Sub)
         Assert.That(InputBoxPwd("Key", "Title", "", -1, -1, "*"), Iz.EqualTo("secret"))
+        ' Closed by its window's button, it gives nothing, not the answer before.
+        OnDialog(Of frmInputBoxPass)(Sub(P) P.Close())
+        Assert.That(InputBoxPwd("Key"), Iz.EqualTo(""))
         OnDialog(Of frmInputBoxPass)(Sub(P)
                                          P.txtPwd.Text = "typed"
                                          P.Cancel_Button.PerformClick()

@@ -89,6 +89,11 @@ Public Class DxfTests
         Assert.That(F.tslModInfo.Text, Does.Contain("None"))
         Click(F.tsbFlipHor)
         Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(-100000))
+        ' From the horizontal mirror straight to the vertical one mirrors both axes: a half turn,
+        ' which keeps the bulge's direction.
+        Run(F, "ModifyDXF", Field(F, "CurrRot"), [Enum].ToObject(Field(F, "CurrFlip").GetType, 1))
+        Assert.That(DXF_Lib.LineArray(0).X1, Iz.EqualTo(100000))
+        Assert.That(DXF_Lib.VertexArray(0).B, Iz.EqualTo(-1))
     End Sub
 
     <Test>

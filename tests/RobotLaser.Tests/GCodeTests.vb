@@ -207,6 +207,8 @@ Public Class GCodeTests
         Assert.That(L, Has.Member("G1 X14  S500"))
         Assert.That(L, Has.No.Member("G1 X1 S1000"))
         Assert.That(FindDrawArea(New List(Of String)(L)).Area, Iz.EqualTo(New RectangleF(10, 20, 4, 2)), "the frame runs round the picture")
+        ' A negative coordinate takes the offset as a whole number.
+        Assert.That(F.Set_Offset(New List(Of String) From {"G1 X-5 Y-3"}, 2, 1), Iz.EqualTo({"G1 X-3 Y-2 "}))
         F.LoadGCode(Path)
         Assert.That(Code(), Iz.EqualTo(L.Where(Function(X) X <> "").ToList))
         Assert.That(Field(F, "txtWidth").Text, Iz.EqualTo("4"))
@@ -216,10 +218,11 @@ Public Class GCodeTests
     <Test>
     Public Sub ViewDrawsTheCodeAndViewRasterShowsThePicture()
         F.LoadFile(Greys())
-        ApplConst.OriginX = 5
-        ApplConst.OriginY = 7
+        ApplConst.OriginX = -5
+        ApplConst.OriginY = -7
         Click(F.tsbGenerate)
-        ' With an origin, the window's picture and the view show the code as without one.
+        ' With an origin that makes the code negative, the window's picture and the view show the
+        ' code as without one.
         Assert.That(CType(F.picImage.Image, Bitmap).GetPixel(2, 0).ToArgb, Iz.EqualTo(Color.Blue.ToArgb))
         Click(F.tsbViewGCode)
         Dim V As frmView = Application.OpenForms.OfType(Of frmView).Single

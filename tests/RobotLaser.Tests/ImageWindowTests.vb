@@ -106,6 +106,22 @@ Public Class ImageWindowTests
         For X As Integer = 0 To 19
             Assert.That({0, 255}, Has.Member(CInt(Shown().GetPixel(X, 3).R)))
         Next
+        ' A narrow 24-bit picture: three bytes a pixel, each row padded to whole words.
+        Dim Narrow As New Bitmap(5, 2, Imaging.PixelFormat.Format24bppRgb)
+        Narrow.SetPixel(0, 1, Color.White)
+        Dim A As New ImgArray(Narrow)
+        A.Discretize(50)
+        Narrow = A.Release()
+        For Y As Integer = 0 To 1
+            For X As Integer = 0 To 4
+                Assert.That(Narrow.GetPixel(X, Y).ToArgb, Iz.EqualTo(If(X = 0 And Y = 1, Color.White, Color.Black).ToArgb), X & ", " & Y)
+            Next
+        Next
+        ' A 32-bit pixel reads and writes as its own colour.
+        A = New ImgArray(New Bitmap(2, 1))
+        A(0, 0) = Color.FromArgb(255, 10, 20, 30)
+        Assert.That(A(0, 0), Iz.EqualTo(Color.FromArgb(255, 10, 20, 30)))
+        Assert.That(A.Release().GetPixel(0, 0), Iz.EqualTo(Color.FromArgb(255, 10, 20, 30)))
     End Sub
 
     <Test>

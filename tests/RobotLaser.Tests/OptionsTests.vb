@@ -116,6 +116,10 @@ Public Class OptionsTests
         OnDialog(Of frmPwrCurves)(Sub(P)
                                       Dim G As DataGridView = Field(P, "dgvCurve")
                                       G.CurrentCell = G.Item(0, 1)
+                                      ' A row with an empty and a wrong cell is passed over.
+                                      G.Rows.Add("Half", "x")
+                                      G.Item(9, 2).Value = 0
+                                      G.CurrentCell = G.Item(0, 2)
                                       P.OK_Button.PerformClick()
                                   End Sub)
         Options(Sub(O)

@@ -17,17 +17,18 @@ Public Module Program
     End Sub
 
     ''' <summary>
-    ''' Starts the program; with Language set, that choice is made in the language window.
-    ''' Returns the main window.
+    ''' Starts the program in Folder, by default its own; with Language set, that choice is made
+    ''' in the language window. Returns the main window.
     ''' </summary>
-    Public Function Start(Optional Language As String = Nothing) As frmMain
+    Public Function Start(Optional Language As String = Nothing, Optional Folder As String = Nothing) As frmMain
         If ApplConst.F_Main IsNot Nothing Then ApplConst.F_Main.Close()
-        Environment.CurrentDirectory = Dir
+        Environment.CurrentDirectory = If(Folder, Dir)
         Dim S As New frmStart
         Dim T As New Timer With {.Interval = 100}
         AddHandler T.Tick, Sub()
                                T.Stop()
                                Dim Rb = If(Language = "it-IT", S.rbIT, S.rbEN)
+                               Offered = Rb.Enabled
                                Rb.Checked = True
                                S.btnOk.PerformClick()
                            End Sub
@@ -37,6 +38,9 @@ Public Module Program
         Pump()
         Return ApplConst.F_Main
     End Function
+
+    ''' <summary>Whether the language window offered the language that Start chose.</summary>
+    Public Offered As Boolean
 
     ''' <summary>The image window that the main window shows.</summary>
     Public Function Image() As frmImage

@@ -3,8 +3,13 @@ Public Class StartTests
 
     <Test>
     Public Sub StartWithDefaultsShowsLanguageChoiceThenMainWindowReadyWithVersion()
-        WriteCfg(Nothing)
-        Dim Main = Start("en-US")
+        ' Started from another folder, with no configuration there: the language folders stand
+        ' beside the program.
+        Dim Elsewhere As String = IO.Path.Combine(Dir, "elsewhere")
+        If IO.Directory.Exists(Elsewhere) Then IO.Directory.Delete(Elsewhere, True)
+        IO.Directory.CreateDirectory(Elsewhere)
+        Dim Main = Start("en-US", Elsewhere)
+        Assert.That(Offered, Iz.True)
         Assert.That(Main.Visible, Iz.True)
         ' The default port, COM1, is not there: the status bar says why.
         Assert.That(Grbl.LastError, Iz.Not.Empty)
