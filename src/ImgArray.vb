@@ -26,7 +26,7 @@ Public Class ImgArray
     End Enum
 
     Private _Width As Integer
-    Private _Heigh As Integer
+    Private _Height As Integer
     Private _Depth As Integer
     Private _Array() As Byte
     Private _Img As Bitmap
@@ -42,7 +42,7 @@ Public Class ImgArray
             Dim p As Long
             Dim C As Color
             If _Array Is Nothing Then Return Color.Black
-            If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return Color.White
+            If Row < 0 Or Col < 0 Or Row >= _Height Or Col >= _Width Then Return Color.White
 
             ' Offset of the pixel's first byte, each row Stride bytes long. Example: stride 400,
             ' depth 4, row 2, col 3 gives 812. The bytes are blue, green, red and, at 32 bits,
@@ -55,7 +55,7 @@ Public Class ImgArray
             Dim p As Long
             Dim C As Long
             If _Array Is Nothing Then Return
-            If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return
+            If Row < 0 Or Col < 0 Or Row >= _Height Or Col >= _Width Then Return
             p = Row * _bmpData.Stride + Col * _Depth
             C = value.ToArgb
             _Array(p) = CByte(C And 255)
@@ -76,7 +76,7 @@ Public Class ImgArray
             Dim i As Integer
             Dim n As Byte
             If _Array Is Nothing Then Return 0
-            If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return 255
+            If Row < 0 Or Col < 0 Or Row >= _Height Or Col >= _Width Then Return 255
             If (Channel And 15) = 0 Then Return 0
 
             p = Row * _bmpData.Stride + Col * _Depth
@@ -93,7 +93,7 @@ Public Class ImgArray
         Set(Grey As Byte)
             Dim p As Long
             If _Array Is Nothing Then Return
-            If Row < 0 Or Col < 0 Or Row >= _Heigh Or Col >= _Width Then Return
+            If Row < 0 Or Col < 0 Or Row >= _Height Or Col >= _Width Then Return
             If (Channel And 15) = 0 Then Return
             p = Row * _bmpData.Stride + Col * _Depth
             ' Unselected channels are set to 0 and alpha, at 32 bits, to 255; writes outside the
@@ -142,7 +142,7 @@ Public Class ImgArray
         _Img = Nothing
         _Array = Nothing
         _Width = 0
-        _Heigh = 0
+        _Height = 0
         _Depth = 0
     End Sub
 
@@ -154,7 +154,7 @@ Public Class ImgArray
         Dim rect As Rectangle
         _Img = Img
         _Width = _Img.Width
-        _Heigh = _Img.Height
+        _Height = _Img.Height
         rect = New Rectangle(0, 0, _Img.Width, _Img.Height)
         ' Locked in the image's own pixel format; it stays locked until Release.
         _bmpData = _Img.LockBits(rect, Imaging.ImageLockMode.ReadWrite, _Img.PixelFormat)
@@ -181,21 +181,21 @@ Public Class ImgArray
     ''' Values equal to Threshold become black; all three channels are rewritten, with alpha 255.
     ''' </summary>
     Public Sub Discretize(Optional Threshold As Byte = 127)
-        For Heigh As Integer = 0 To _Heigh - 1
-            For Width As Integer = 0 To _Width - 1
-                If GreyVal(Heigh, Width) > Threshold Then
-                    GreyVal(Heigh, Width) = ImgColor.White
+        For Row As Integer = 0 To _Height - 1
+            For Col As Integer = 0 To _Width - 1
+                If GreyVal(Row, Col) > Threshold Then
+                    GreyVal(Row, Col) = ImgColor.White
                 Else
-                    GreyVal(Heigh, Width) = ImgColor.Black
+                    GreyVal(Row, Col) = ImgColor.Black
                 End If
             Next
         Next
     End Sub
 
     Public Sub Contour()
-        For Heigh As Integer = 0 To _Heigh - 1
-            For Width As Integer = 0 To _Width - 1
-                If GreyVal(Heigh, Width) = ImgColor.Black Then GreyVal(Heigh, Width) = ImgColor.White
+        For Row As Integer = 0 To _Height - 1
+            For Col As Integer = 0 To _Width - 1
+                If GreyVal(Row, Col) = ImgColor.Black Then GreyVal(Row, Col) = ImgColor.White
             Next
         Next
     End Sub

@@ -60,7 +60,7 @@ Partial Public NotInheritable Class frmAbout
         Close()
     End Sub
 
-    Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles picPayPal.Click
+    Private Sub picPayPal_Click(sender As Object, e As EventArgs) Handles picPayPal.Click
         If ApplConst.Culture.ToLower.Contains("it") Then
             System.Diagnostics.Process.Start("http://www.donations.example/app/PayPalIT.htm")
         Else

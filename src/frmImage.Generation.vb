@@ -12,7 +12,7 @@ Partial Public Class frmImage
     ''' </summary>
     Friend Sub Generate()
         GCode.Clear()
-        k = ""
+        LastAdded = ""
         ApplConst.MaxSpeed = CInt(nudMaxSpeed.Value)
         For Each Line As String In Header
             CodeAdd(GCode, Line)

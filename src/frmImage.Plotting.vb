@@ -4,7 +4,7 @@ Partial Public Class frmImage
     ''' <summary>
     ''' Last line added by CodeAdd, used to skip consecutive repeats.
     ''' </summary>
-    Private k As String
+    Private LastAdded As String
     Private r As Integer
 
 #Region "Private Function"
@@ -204,7 +204,7 @@ Partial Public Class frmImage
 
         ' This local hides the field B.
         Dim B As SolidBrush = New SolidBrush(Black)
-        Dim myA As GCodeLimit
+        Dim Limit As GCodeLimit
 
         Dim OldX As Single = 0
         Dim NewX As Single
@@ -213,14 +213,14 @@ Partial Public Class frmImage
         Dim NewY As Single
         Dim NewS As Integer = 0
 
-        myA = FindDrawArea(GCode)
+        Limit = FindDrawArea(GCode)
 
-        txtWidth.Text = myA.Area.Width.ToString
-        txtHeight.Text = myA.Area.Height.ToString
+        txtWidth.Text = Limit.Area.Width.ToString
+        txtHeight.Text = Limit.Area.Height.ToString
 
         ' These must be set before SetOrigin, since ShiftOrigin offsets by them.
-        ImgWidth = myA.Area.Width
-        ImgHeight = myA.Area.Height
+        ImgWidth = Limit.Area.Width
+        ImgHeight = Limit.Area.Height
 
         Call SetOrigin(-1)
 
@@ -250,7 +250,7 @@ Partial Public Class frmImage
 
         Using MyGraph As Graphics = Graphics.FromImage(bmp)
             ' The area's corner is the bitmap's bottom left, so that an origin keeps the code on it.
-            MyGraph.TranslateTransform(-myA.Area.X / Resolution, myA.Area.Y / Resolution)
+            MyGraph.TranslateTransform(-Limit.Area.X / Resolution, Limit.Area.Y / Resolution)
             pb.Value = 0
 
             For Each Item As String In GCode
@@ -342,7 +342,7 @@ Partial Public Class frmImage
         picImage.Visible = True
         Pen.Dispose()
         B.Dispose()
-        Return myA
+        Return Limit
     End Function
     Private Sub SetOrigin(Optional ByVal OBase As Integer = -1)
         Dim p As Point
@@ -640,15 +640,15 @@ Partial Public Class frmImage
     End Function
 
     ''' <summary>
-    ''' Adds the line unless it equals the last one added, held in k; Duplicate forces it in. One
+    ''' Adds the line unless it equals the last one added, held in LastAdded; Duplicate forces it in. One
     ''' Replace pass halves runs of spaces, so three or four spaces become two.
     ''' </summary>
     Private Sub CodeAdd(ByRef GCode As List(Of String), ByRef Item As String, Optional ByVal Duplicate As Boolean = False)
         Dim itm As String = Strip(Item).Replace("  ", " ")
 
-        If Duplicate Or itm <> k Then
+        If Duplicate Or itm <> LastAdded Then
             GCode.Add(itm)
-            k = itm
+            LastAdded = itm
         End If
 
     End Sub

@@ -223,7 +223,7 @@ Partial Public Class frmOptions
         If MustRestart Then
             F_Main.Form(-1)
             F_Main.Conn(False)
-            Dim newf() As Form
+            Dim ToClose() As Form
             Dim i As Integer = 0
             ' The forms to close are gathered into an array first, because closing a form while
             ' enumerating OpenForms would change the collection being walked.
@@ -233,17 +233,17 @@ Partial Public Class frmOptions
                 If f.Tag Is Nothing OrElse Not f.Tag.ToString.ToLower.Contains("setup") Then
                     ' The array is grown one slot past the entries filled, so its last element
                     ' stays Nothing. That is why each entry is checked at 276.
-                    ReDim Preserve newf(i + 1)
-                    newf(i) = f
+                    ReDim Preserve ToClose(i + 1)
+                    ToClose(i) = f
                     i += 1
                 End If
             Next
             Dim sfs As New frmStart
             sfs.Show()
-            For i = 0 To newf.Length - 1
-                If newf(i) IsNot Nothing Then
-                    newf(i).Close()
-                    newf(i).Dispose()
+            For i = 0 To ToClose.Length - 1
+                If ToClose(i) IsNot Nothing Then
+                    ToClose(i).Close()
+                    ToClose(i).Dispose()
                 End If
             Next
             Me.Close()

@@ -17,7 +17,7 @@ Public Class frmPwrCurves
     Me.Close()
   End Sub
 
-  Private Sub frmProfili_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+  Private Sub frmPwrCurves_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
     dgvCurve.Rows.Clear()
     ' Rows.Add inserts above the new-entry row, so Linear lands at index 0.
     dgvCurve.RowCount = 1
@@ -28,12 +28,12 @@ Public Class frmPwrCurves
 
     'Text format  Name : 0 : 32 : 64 : 96 : 128 : 160 : 192 : 224 : 255 
     Dim Tx As String
-    Dim Find() As String
+    Dim Fields() As String
     For Each Tx In ApplConst.Curves
-      Find = Tx.Split(":"c)
+      Fields = Tx.Split(":"c)
       ' A line with fewer than ten fields throws and is skipped.
       Try
-        dgvCurve.Rows.Add(Find(0).Trim(), Find(1).Trim(), Find(2).Trim(), Find(3).Trim(), Find(4).Trim(), Find(5).Trim(), Find(6).Trim(), Find(7).Trim(), Find(8).Trim(), Find(9).Trim())
+        dgvCurve.Rows.Add(Fields(0).Trim(), Fields(1).Trim(), Fields(2).Trim(), Fields(3).Trim(), Fields(4).Trim(), Fields(5).Trim(), Fields(6).Trim(), Fields(7).Trim(), Fields(8).Trim(), Fields(9).Trim())
       Catch
       End Try
     Next
@@ -58,7 +58,7 @@ Public Class frmPwrCurves
     OK_Button_Click(OK_Button, EventArgs.Empty)
   End Sub
 
-  Private Sub ddgvCurve_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCurve.RowEnter
+  Private Sub dgvCurve_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCurve.RowEnter
     'Prendo la selezionata
     ' Only a whole row is taken: a name and nine numbers. Under Mono the row is entered while
     ' Rows.Add is still filling it, before its last value.
