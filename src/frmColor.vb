@@ -38,7 +38,6 @@ Public Class frmColor
         Dim Dist As Integer = 40
         Dim i As Integer
         Dim idx As Integer
-        Dim tmpclr As Color
         For i = 0 To 8 - 1
             ColorShape(i) = New PictureBox
             With ColorShape(i)
@@ -49,8 +48,7 @@ Public Class frmColor
                 .Top = pbRef.Top
                 .Size = pbRef.Size
                 ' Bit 0 of i drives red, bit 1 green, bit 2 blue; e.g. i=5 gives (255,0,255).
-                tmpclr = Color.FromArgb(255, IIf((i Mod 8 And 1) > 0, 255, 0), IIf((i Mod 8 And 2) > 0, 255, 0), IIf((i Mod 8 And 4) > 0, 255, 0))
-                .BackColor = tmpclr
+                .BackColor = Color.FromArgb(255, IIf((i Mod 8 And 1) > 0, 255, 0), IIf((i Mod 8 And 2) > 0, 255, 0), IIf((i Mod 8 And 4) > 0, 255, 0))
                 .Tag = i.ToString
                 AddHandler .Click, AddressOf Color_Click
             End With

@@ -398,9 +398,9 @@ Partial Public Class frmImage
             ' to 299 + dxfOffset, and MinY to the bottom row.
             g.DrawLine(P,
             dxfOffset + (X0 - DXF_Lib.MinX) * DXF_Lib.Scaling,
-            dxfOffset + CInt((bmp.Height - 1 - (Y0 - DXF_Lib.MinY) * DXF_Lib.Scaling) / 1),
+            dxfOffset + CInt(bmp.Height - 1 - (Y0 - DXF_Lib.MinY) * DXF_Lib.Scaling),
             dxfOffset + (X1 - DXF_Lib.MinX) * DXF_Lib.Scaling,
-            dxfOffset + CInt((bmp.Height - 1 - (Y1 - DXF_Lib.MinY) * DXF_Lib.Scaling) / 1))
+            dxfOffset + CInt(bmp.Height - 1 - (Y1 - DXF_Lib.MinY) * DXF_Lib.Scaling))
 
         End Using
 
@@ -470,7 +470,7 @@ Partial Public Class frmImage
             Skip = -Math.Abs(A2 - A1)
             Bounds.X = dxfOffset + CInt((x - DXF_Lib.MinX - R) * DXF_Lib.Scaling)
             ' The box's top edge comes from y + R, because y is inverted.
-            Bounds.Y = dxfOffset + CInt((bmp.Height - 1 - (y - DXF_Lib.MinY + R) * DXF_Lib.Scaling) / 1)
+            Bounds.Y = dxfOffset + CInt(bmp.Height - 1 - (y - DXF_Lib.MinY + R) * DXF_Lib.Scaling)
             Bounds.Height = R * 2 * DXF_Lib.Scaling
             Bounds.Width = R * 2 * DXF_Lib.Scaling
             ' A box with zero width or height is not passed to DrawArc; this includes a radius

@@ -199,11 +199,10 @@ Partial Public Class frmImage
     End Sub
 
     Private Function ShowGCode() As ApplConst.GCodeLimit
-        Dim Black As Color = Color.Blue
-        Dim Pen As Pen = New Pen(Black, 1)
+        Dim Pen As Pen = New Pen(Color.Blue, 1)
 
         ' This local hides the field B.
-        Dim B As SolidBrush = New SolidBrush(Black)
+        Dim B As SolidBrush = New SolidBrush(Color.Blue)
         Dim Limit As GCodeLimit
 
         Dim OldX As Single = 0
@@ -227,7 +226,7 @@ Partial Public Class frmImage
         ' The bitmap is the toolpath area divided by Resolution. For example, a width of 100 with
         ' Resolution 0.1 gives 1001 pixels: one more, so that both edges of the area are drawn, and a
         ' drawing with nothing in it still has a picture.
-        Dim bmp As Bitmap = New Bitmap(CInt(CSng(ImgWidth) / Resolution) + 1, CInt(CSng(ImgHeight) / Resolution) + 1)
+        Dim bmp As Bitmap = New Bitmap(CInt(ImgWidth / Resolution) + 1, CInt(ImgHeight / Resolution) + 1)
 
 
         picImage.Image = bmp
@@ -462,24 +461,24 @@ Partial Public Class frmImage
 
             If Item.ToLower.Contains("start h") Then
                 HBuffering = True
-                ' Section markers gain a trailing Chr(13) here and again in the second pass, so
+                ' Section markers gain a trailing vbCr here and again in the second pass, so
                 ' they leave with two.
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             If Item.ToLower.Contains("end h") Then
                 HBuffering = False
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             If Item.ToLower.Contains("start v") Then
                 VBuffering = True
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             If Item.ToLower.Contains("end v") Then
                 VBuffering = False
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             ' A section's end writes the end of the run it holds.
@@ -565,22 +564,22 @@ Partial Public Class frmImage
         For Each Item As String In Out
             If (Item.ToLower.Contains("start v")) Then
                 VBuffering = True
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             If (Item.ToLower.Contains("end v")) Then
                 VBuffering = False
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             If (Item.ToLower.Contains("start h")) Then
                 HBuffering = True
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             If (Item.ToLower.Contains("end h")) Then
                 HBuffering = False
-                Item += Chr(13)
+                Item += vbCr
             End If
 
             ' The last point of a section stays, whatever its S.

@@ -9,11 +9,6 @@ Partial Public Class frmImage
 #Region "Gestione controlli dopo selezione modalità scansione"
 
     Private Sub SetValidTSButtons()
-        ' Packs the modes into one number, e.g. TraceMode 2, PatternMode 1, DotMode on and no
-        ' border give 2 + 16 + 32 = 50.
-        Dim ModeCode As Long = ApplConst.TraceMode + ApplConst.PatternMode * 16 _
-                    + IIf(ApplConst.DotMode, 32, 0) _
-                    + IIf(ApplConst.WhiteBorder, 64, 0)
         Select Case ApplConst.TraceMode
             'Invio dettaglio Raster D2T+NQE
             Case TraceType.D2T_NQE
@@ -72,20 +67,6 @@ Partial Public Class frmImage
                 tsbDXF.Enabled = True
 
         End Select
-
-        Select Case ApplConst.PatternMode
-            Case PatternType.Single
-
-            Case PatternType.Sinusoidal
-
-            Case PatternType.Horizontal
-
-
-        End Select
-
-        If ApplConst.DotMode Then
-        Else
-        End If
 
         ' The handlers are called directly because EnabledChanged fires only when the value
         ' actually changes, and the button look must match the new mode either way.
@@ -389,32 +370,20 @@ Partial Public Class frmImage
 
     Private Function imgDirther(input As Bitmap) As Bitmap
         ApplConst.F_Main.Info("Dirtering...")
-        Dim newImage As Bitmap = New Bitmap(input)
+        Dim ditherCol = New List(Of Color)
 
-        Using newImage
-            Dim tehImage As Bitmap = New Bitmap(newImage.Width, newImage.Height)
-            Using gr As Graphics = Graphics.FromImage(tehImage)
+        ' The eight corners of the RGB cube; Floyd-Steinberg snaps every pixel to one of
+        ' them and spreads the error to its neighbours.
+        ditherCol.Add(Color.FromArgb(0, 0, 0))
+        ditherCol.Add(Color.FromArgb(255, 0, 0))
+        ditherCol.Add(Color.FromArgb(0, 255, 0))
+        ditherCol.Add(Color.FromArgb(0, 0, 255))
+        ditherCol.Add(Color.FromArgb(255, 255, 0))
+        ditherCol.Add(Color.FromArgb(255, 0, 255))
+        ditherCol.Add(Color.FromArgb(0, 255, 255))
+        ditherCol.Add(Color.FromArgb(255, 255, 255))
 
-                gr.DrawImage(newImage, 0, 0)
-
-                Dim ditherCol = New List(Of Color)
-
-                ' The eight corners of the RGB cube; Floyd-Steinberg snaps every pixel to one of
-                ' them and spreads the error to its neighbours.
-                ditherCol.Add(Color.FromArgb(0, 0, 0))
-                ditherCol.Add(Color.FromArgb(255, 0, 0))
-                ditherCol.Add(Color.FromArgb(0, 255, 0))
-                ditherCol.Add(Color.FromArgb(0, 0, 255))
-                ditherCol.Add(Color.FromArgb(255, 255, 0))
-                ditherCol.Add(Color.FromArgb(255, 0, 255))
-                ditherCol.Add(Color.FromArgb(0, 255, 255))
-                ditherCol.Add(Color.FromArgb(255, 255, 255))
-
-                imgDirther = FloydSteinbergDither.Process(newImage, ditherCol.ToArray())
-            End Using
-            tehImage.Dispose()
-
-        End Using
+        imgDirther = FloydSteinbergDither.Process(input, ditherCol.ToArray())
         ApplConst.F_Main.Info("END Dirtering...")
     End Function
 
@@ -424,7 +393,7 @@ Partial Public Class frmImage
         ' message and is refused.
         If ch <> "."c And _
            ch <> "0"c And ch <> "1"c And ch <> "2"c And ch <> "3"c And ch <> "4"c And ch <> "5"c And ch <> "6"c And ch <> "7"c And _
-           ch <> "8"c And ch <> "9"c And AscW(ch) <> 8 And AscW(ch) <> 13 Then
+           ch <> "8"c And ch <> "9"c And ch <> ControlChars.Back And ch <> ControlChars.Cr Then
             MessageBox.Show("Caratteri permessi: '0'-'9' e '.' come separatore decimale", "Valore non valido", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If
@@ -441,7 +410,7 @@ Partial Public Class frmImage
             If cbLockRatio.Checked Then
                 ' With the ratio locked, height follows width / Ratio: Ratio 1.5 and width 300
                 ' give height 200.
-                ApplConst.ImgHeight = Round(Round(oldWidth / Ratio))
+                ApplConst.ImgHeight = Round(oldWidth / Ratio)
                 txtHeight.Text = ApplConst.ImgHeight.ToString
             End If
             ApplConst.ImgWidth = lastValue
@@ -469,7 +438,7 @@ Partial Public Class frmImage
 
             If cbLockRatio.Checked Then
                 ' With the ratio locked, width follows height * Ratio.
-                ApplConst.ImgWidth = Round(Round(oldHeight * Ratio))
+                ApplConst.ImgWidth = Round(oldHeight * Ratio)
                 txtWidth.Text = ApplConst.ImgWidth.ToString
             End If
             ApplConst.ImgHeight = lastValue

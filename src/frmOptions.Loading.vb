@@ -168,7 +168,7 @@ Partial Public Class frmOptions
         Loop Until I > 7
         Me.chkOrto.Checked = OrtoScan
         ' The control shows the resolution times 100. For example, 0.25 is shown as 25. ArcResol
-        ' at 247 uses the same scale.
+        ' below uses the same scale.
         Me.nudVectResol.Value = Math.Min(Me.nudVectResol.Maximum, Math.Max(Me.nudVectResol.Minimum, VectResol * 100))
         Me.rbSortXY.Checked = VectSorted = SortType.XY
         Me.rbSortX.Checked = VectSorted = SortType.X
@@ -232,7 +232,7 @@ Partial Public Class frmOptions
                 ' form is closed.
                 If f.Tag Is Nothing OrElse Not f.Tag.ToString.ToLower.Contains("setup") Then
                     ' The array is grown one slot past the entries filled, so its last element
-                    ' stays Nothing. That is why each entry is checked at 276.
+                    ' stays Nothing. That is why each entry is checked below.
                     ReDim Preserve ToClose(i + 1)
                     ToClose(i) = f
                     i += 1
@@ -266,8 +266,7 @@ Partial Public Class frmOptions
             ColorShape(I).Left = pbRef.Left
             ColorShape(I).Top = pbRef.Top + (I * 30)
             ColorShape(I).Size = pbRef.Size
-            Dim clr As Color = Color.FromArgb(255, IIf((I And 1) > 0, 255, 0), IIf((I And 2) > 0, 255, 0), IIf((I And 4) > 0, 255, 0))
-            ColorShape(I).BackColor = clr
+            ColorShape(I).BackColor = Color.FromArgb(255, IIf((I And 1) > 0, 255, 0), IIf((I And 2) > 0, 255, 0), IIf((I And 4) > 0, 255, 0))
             TxtClr(I) = New TextBox
             TxtClr(I).Parent = Me.gbColorMap
             TxtClr(I).Left = txtClrRef.Left
