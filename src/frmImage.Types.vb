@@ -5,9 +5,6 @@ Imports System.Data.OleDb
 Imports System.Net.Sockets
 Imports System.Drawing.Drawing2D
 
-
-Imports RobotLaser.Library
-Imports RobotLaser.Library.Utils
 #End Region
 
 
