@@ -76,7 +76,7 @@ Public Class ImgArray
             Dim i As Integer
             Dim n As Byte
             If _Array Is Nothing Then Return 0
-            If Row < 0 Or Col < 0 Or Row >= _Height Or Col >= _Width Then Return 255
+            If Row < 0 Or Col < 0 Or Row >= _Height Or Col >= _Width Then Return ImgColor.White
             If (Channel And 15) = 0 Then Return 0
 
             p = Row * _bmpData.Stride + Col * _Depth

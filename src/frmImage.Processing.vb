@@ -415,9 +415,9 @@ Partial Public Class frmImage
             End If
             ApplConst.ImgWidth = lastValue
 
-            ' The drawing extent is divided by 10000 and by the width: an extent of 2,000,000 and
-            ' width 200 give a scale of 1.
-            If DXFMode Then DXF_Lib.DXF_Scale = (DXF_Lib.MaxX - DXF_Lib.MinX) / 10000 / ApplConst.ImgWidth
+            ' The drawing extent is divided by Units (10000) and by the width: an extent of
+            ' 2,000,000 and width 200 give a scale of 1.
+            If DXFMode Then DXF_Lib.DXF_Scale = (DXF_Lib.MaxX - DXF_Lib.MinX) / DXF_Lib.Units / ApplConst.ImgWidth
 
             ' The scale is set before SetOrigin so the origin is computed from the new size. The
             ' existing code is then stale, hence the invalidation.
@@ -443,7 +443,7 @@ Partial Public Class frmImage
             End If
             ApplConst.ImgHeight = lastValue
 
-            If DXFMode Then DXF_Lib.DXF_Scale = (DXF_Lib.MaxY - DXF_Lib.MinY) / 10000 / ApplConst.ImgHeight
+            If DXFMode Then DXF_Lib.DXF_Scale = (DXF_Lib.MaxY - DXF_Lib.MinY) / DXF_Lib.Units / ApplConst.ImgHeight
 
             SetOrigin(-1) 'avendo modificato l'immagine, il dxf è cambiato, ricalcolo dimensioni di ingombro e origine
             userAdjust()
