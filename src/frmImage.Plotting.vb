@@ -639,8 +639,8 @@ Partial Public Class frmImage
     End Function
 
     ''' <summary>
-    ''' Adds the line unless it equals the last one added, held in LastAdded; Duplicate forces it in. One
-    ''' Replace pass halves runs of spaces, so three or four spaces become two.
+    ''' Adds the line unless it equals the last one added, held in LastAdded; Duplicate forces it
+    ''' in. One Replace pass halves runs of spaces, so three or four spaces become two.
     ''' </summary>
     Private Sub CodeAdd(ByRef GCode As List(Of String), ByRef Item As String, Optional ByVal Duplicate As Boolean = False)
         Dim itm As String = Strip(Item).Replace("  ", " ")
